@@ -21,8 +21,8 @@ Partial Class frmSYS001
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.lblVersion = New ISJ.Win.Controls.LabelEx()
-        Me.lblCopyright = New ISJ.Win.Controls.LabelEx()
+        Me.lblVersion = New TORVAVIK.Win.Controls.LabelEx()
+        Me.lblCopyright = New TORVAVIK.Win.Controls.LabelEx()
         Me.picTitle = New System.Windows.Forms.PictureBox()
         CType(Me.picTitle, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -82,7 +82,7 @@ Partial Class frmSYS001
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents lblVersion As ISJ.Win.Controls.LabelEx
-    Friend WithEvents lblCopyright As ISJ.Win.Controls.LabelEx
+    Friend WithEvents lblVersion As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents lblCopyright As TORVAVIK.Win.Controls.LabelEx
     Friend WithEvents picTitle As System.Windows.Forms.PictureBox
 End Class

@@ -1,8 +1,8 @@
 Imports System
-Imports ISJ.Base
-Imports ISJ.Common
-Imports ISJ.Win
-Imports ISJ.Win.Controls
+Imports TORVAVIK.Base
+Imports TORVAVIK.Common
+Imports TORVAVIK.Win
+Imports TORVAVIK.Win.Controls
 
 Public NotInheritable Class frmSYS001
     ''' <summary>

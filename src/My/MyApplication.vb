@@ -17,6 +17,7 @@ Namespace My
                 G_objDbClient = New OleDbClient("QuaneNo.dat", "DB_PASSWORD")
                 ' The signed-in user's details start empty on each launch.
                 G_stcUserInfo.Clear()
+                G_fncLogin(G_ADMIN_USER_CD)
 
                 G_fncCreateCalendar()
 

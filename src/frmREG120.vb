@@ -1,0 +1,36 @@
+''' <summary>
+''' メインメニュー：各画面をMDI子フォームとして開く。
+''' </summary>
+Public Class frmREG120
+
+    ''' <summary>個人予定カレンダーの表示種別</summary>
+    Public Enum FORM_TYPE As Integer
+        ''' <summary>個人予定（月表示）</summary>
+        MONTH = 0
+        ''' <summary>個人休暇カレンダー</summary>
+        HOLIDAY = 1
+    End Enum
+
+    Private Sub frmREG120_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            Me.Text = My.Application.Info.Title
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>画面をMDI子フォームとして開く</summary>
+    Private Sub P_subShowChild(ByVal frmChild As Form)
+        Try
+            frmChild.MdiParent = Me
+            frmChild.Show()
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+
+End Class
