@@ -25,7 +25,7 @@ Partial Class frmMST062
         Me.btnReg = New System.Windows.Forms.Button
         Me.pnlRunButton = New System.Windows.Forms.Panel
         Me.btnExcelOutput = New System.Windows.Forms.Button
-        Me.eshList = New ISJ.Win.Controls.SheetEx
+        Me.eshList = New TORVAVIK.Win.Controls.SheetEx
         Me.pnlRunButton.SuspendLayout()
         CType(Me.eshList, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -125,7 +125,7 @@ Partial Class frmMST062
         Me.eshList.Size = New System.Drawing.Size(936, 546)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = ISJ.Win.Controls.SheetEx.SrotStrings.Arrow
+        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.Arrow
         Me.eshList.TabIndex = 0
         '
         'frmMST062
@@ -154,5 +154,5 @@ Partial Class frmMST062
     Friend WithEvents btnReg As System.Windows.Forms.Button
     Friend WithEvents pnlRunButton As System.Windows.Forms.Panel
     Friend WithEvents btnExcelOutput As System.Windows.Forms.Button
-    Friend WithEvents eshList As ISJ.Win.Controls.SheetEx
+    Friend WithEvents eshList As TORVAVIK.Win.Controls.SheetEx
 End Class

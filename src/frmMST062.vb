@@ -527,7 +527,7 @@ Public Class frmMST062
             strSql.Append(vbCrLf).Append("    ,BMT062.END_TIME")
             ' A constant literal fills the preview column, so every loaded row shows the preview
             ' text.
-            strSql.Append(vbCrLf).Append("    ,").Append(ISJ.Common.Utility.UtilString.ToSql(CType(LIST_COL_NO.SAMPLE, LIST_COL_NO).ToString)).Append("           AS SAMPLE")
+            strSql.Append(vbCrLf).Append("    ,").Append(TORVAVIK.Common.Utility.UtilString.ToSql(CType(LIST_COL_NO.SAMPLE, LIST_COL_NO).ToString)).Append("           AS SAMPLE")
             strSql.Append(vbCrLf).Append("    ,BMT062.DISP_COLOR")
             strSql.Append(vbCrLf).Append("    ,BMT062.DISP_FCOLOR")
             strSql.Append(vbCrLf).Append("    ,BMT062.MEMO")
@@ -605,21 +605,21 @@ Public Class frmMST062
                 strSql.Append(vbTab & "    ,[OUT_ORDER]")
                 strSql.Append(vbTab & "    ,[MEMO]")
                 strSql.Append(") VALUES (")
-                strSql.Append(" ").Append(ISJ.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.WORK_SHIFT, iCnt).Text))
+                strSql.Append(" ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.WORK_SHIFT, iCnt).Text))
                 strSql.Append(",0 ") '「0」固定
                 strSql.Append(",NULL ") '「NULL」固定
                 strSql.Append(",NOW() ")
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilString.ToSql(G_stcUserInfo.strUserCd))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(G_stcUserInfo.strUserCd))
                 strSql.Append(",NOW() ")
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilString.ToSql(G_stcUserInfo.strUserCd))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(G_stcUserInfo.strUserCd))
                 ' Times are written as the cell's display text in HH:mm form.
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.START_TIME, iCnt).Text))
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.END_TIME, iCnt).Text))
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilNumber.ToInt(eshList(LIST_COL_NO.DISP_COLOR, iCnt).Text))
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilNumber.ToInt(eshList(LIST_COL_NO.DISP_FCOLOR, iCnt).Text))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.START_TIME, iCnt).Text))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.END_TIME, iCnt).Text))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilNumber.ToInt(eshList(LIST_COL_NO.DISP_COLOR, iCnt).Text))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilNumber.ToInt(eshList(LIST_COL_NO.DISP_FCOLOR, iCnt).Text))
                 ' OUT_ORDER is always written as 0.
                 strSql.Append(",0 ")
-                strSql.Append(", ").Append(ISJ.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.MEMO, iCnt).Text))
+                strSql.Append(", ").Append(TORVAVIK.Common.Utility.UtilString.ToSql(eshList(LIST_COL_NO.MEMO, iCnt).Text))
                 strSql.Append(");")
 
                 G_objDbClient.ExecuteNonQuery(strSql.ToString)

@@ -17,6 +17,10 @@ Partial Class frmREG120
         Me.mnuMain = New System.Windows.Forms.MenuStrip()
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuMaster = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuMST062 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.stsMain = New System.Windows.Forms.StatusStrip()
+        Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
         Me.lblSearch = New System.Windows.Forms.Label()
         Me.txtSearch = New System.Windows.Forms.TextBox()
@@ -26,7 +30,7 @@ Partial Class frmREG120
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuMaster})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
@@ -39,6 +43,26 @@ Partial Class frmREG120
         '
         Me.mnuExit.Name = "mnuExit"
         Me.mnuExit.Text = "終了(&X)"
+        '
+        'mnuMaster
+        '
+        Me.mnuMaster.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMST062})
+        Me.mnuMaster.Name = "mnuMaster"
+        Me.mnuMaster.Text = "マスタ(&M)"
+        '
+        'mnuMST062
+        '
+        Me.mnuMST062.Name = "mnuMST062"
+        Me.mnuMST062.Text = "勤務シフトマスタメンテナンス"
+        '
+        'stsMain
+        '
+        Me.stsMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblStatus})
+        Me.stsMain.Name = "stsMain"
+        '
+        'lblStatus
+        '
+        Me.lblStatus.Name = "lblStatus"
         '
         'pnlSearch
         '
@@ -67,6 +91,7 @@ Partial Class frmREG120
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1024, 740)
         Me.Controls.Add(Me.pnlSearch)
+        Me.Controls.Add(Me.stsMain)
         Me.Controls.Add(Me.mnuMain)
         Me.IsMdiContainer = True
         Me.MainMenuStrip = Me.mnuMain
@@ -87,4 +112,8 @@ Partial Class frmREG120
     Friend WithEvents pnlSearch As System.Windows.Forms.Panel
     Friend WithEvents lblSearch As System.Windows.Forms.Label
     Friend WithEvents txtSearch As System.Windows.Forms.TextBox
+    Friend WithEvents mnuMaster As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMST062 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -29,6 +29,10 @@ Public Class frmREG120
         End Try
     End Sub
 
+    Private Sub mnuMST062_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMST062.Click
+        P_subShowChild(New frmMST062)
+    End Sub
+
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub

@@ -1,5 +1,7 @@
 Imports TORVAVIK.OleDb
 Imports TORVAVIK.Common.Utility
+Imports GrapeCity.Win.ElTabelle
+Imports GrapeCity.Win.ElTabelle.Editors
 
 ''' <summary>
 ''' Functions shared by the screens.
@@ -64,5 +66,99 @@ Module modBaseFunction
         End Using
         Return True
     End Function
+
+#Region "シート"
+
+    ''' <summary>
+    ''' SQLの結果をシートに表示する：1行ごとに行を追加し、1列目から順に値を入れる。
+    ''' </summary>
+    ''' <param name="blnAddRows">行を追加する</param>
+    ''' <param name="intStartRow">開始行（-1:最終行の次）</param>
+    ''' <param name="intStartCol">開始列（-1:先頭列）</param>
+    Public Function G_fncSqlToSheet(ByVal strSql As String, ByVal eshSheet As Sheet, ByVal blnAddRows As Boolean,
+                                    ByVal intStartRow As Integer, ByVal intStartCol As Integer) As Boolean
+        Dim intRow As Integer = If(intStartRow < 0, eshSheet.MaxRows, intStartRow)
+        Dim intCol As Integer = Math.Max(intStartCol, 0)
+        Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader(strSql)
+            Do While dbReader.Read
+                If intRow >= eshSheet.MaxRows Then
+                    If Not blnAddRows Then Exit Do
+                    eshSheet.MaxRows = intRow + 1
+                End If
+                For i As Integer = 0 To Math.Min(dbReader.FieldCount, eshSheet.MaxColumns - intCol) - 1
+                    eshSheet(intCol + i, intRow).Value = If(dbReader.IsDBNull(i), Nothing, dbReader(i))
+                Next
+                intRow += 1
+            Loop
+        End Using
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' 必須セルチェック：未入力なら「(項目名)を入力してください。」を表示し、セルへ移動してFalseを返す。
+    ''' </summary>
+    Public Function G_fncSheetNeedCheck(ByVal eshSheet As Sheet, ByVal objCell As Cell, ByVal strCaption As String) As Boolean
+        If objCell.Text <> String.Empty Then Return True
+        G_fncMsgBox(strCaption & G_MSG_CD_W0001, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+        eshSheet.ActivePosition = objCell.Position
+        eshSheet.Focus()
+        Return False
+    End Function
+
+    ''' <summary>文字入力の列にする</summary>
+    ''' <param name="blnCode">コード項目</param>
+    Public Function G_fncSetTextEditor(ByVal eshSheet As Sheet, ByVal intCol As Integer, ByVal intMaxLength As Integer,
+                                       ByVal enmImeMode As ImeMode, ByVal blnCode As Boolean) As Boolean
+        Dim objEditor As New TextEditor
+        objEditor.MaxLength = intMaxLength
+        objEditor.ImeMode = enmImeMode
+        eshSheet.Columns(intCol).Editor = objEditor
+        eshSheet.Columns(intCol).ImeMode = enmImeMode
+        Return True
+    End Function
+
+    ''' <summary>表示のみの列にする</summary>
+    Public Function G_fncSetLabelEditor(ByVal eshSheet As Sheet, ByVal intCol As Integer) As Boolean
+        eshSheet.Columns(intCol).Editor = New LabelEditor
+        Return True
+    End Function
+
+    ''' <summary>メイン画面のステータス表示を設定する</summary>
+    Public Function G_fncSetStatusLabel(ByVal strMsg As String) As Boolean
+        For Each objForm As Form In Application.OpenForms
+            If TypeOf objForm Is frmREG120 Then CType(objForm, frmREG120).lblStatus.Text = strMsg
+        Next
+        Return True
+    End Function
+
+#End Region
+
+#Region "Excel出力"
+
+    ''' <summary>マスタ一覧のExcel出力（列見出しと全行）</summary>
+    Public Function G_fncExcelOutput(ByVal eshSheet As Sheet, ByVal strFileName As String) As Boolean
+        Return G_fncElTabelleSaveXlsFile(eshSheet, strFileName, True, -1, -1, False)
+    End Function
+
+    ''' <summary>
+    ''' シートを「(ファイル名).xls」に出力し、出力先を知らせる。出力先はKeyテーブルのSYSTEM_FILE_OUT_PATH、
+    ''' 無ければマイドキュメント。
+    ''' </summary>
+    ''' <param name="blnHeader">列見出しを出力する</param>
+    Public Function G_fncElTabelleSaveXlsFile(ByVal eshSheet As Sheet, ByVal strFileName As String, ByVal blnHeader As Boolean,
+                                              ByVal intRow As Integer, ByVal intCol As Integer, ByVal blnOpen As Boolean) As Boolean
+        Dim strFolder As String = String.Empty
+        Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader(
+                "SELECT KEY_VALUE FROM BMT015 WHERE KEY_CD = @p0", G_SYSTEM_FILE_OUT_PATH)
+            If dbReader.Read Then strFolder = dbReader("KEY_VALUE").ToString
+        End Using
+        If strFolder = String.Empty Then strFolder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Dim strPath As String = IO.Path.Combine(strFolder, strFileName & ".xls")
+        eshSheet.SaveExcel(strPath, blnHeader)
+        G_fncMsgBox(strPath & "に出力しました。", MsgBoxStyle.Information, My.Application.Info.Title)
+        Return True
+    End Function
+
+#End Region
 
 End Module

@@ -1,0 +1,18 @@
+' Stand-in for TORVAVIK.Win.Controls.SheetEx: the library's grid, on the ElTabelle Sheet stand-in.
+Namespace TORVAVIK.Win.Controls
+
+    Public Class SheetEx
+        Inherits GrapeCity.Win.ElTabelle.Sheet
+
+        ''' <summary>How a sorted column's header is marked.</summary>
+        Public Enum SrotStrings
+            Arrow = 0
+            表示文字列
+        End Enum
+
+        Public Property SortAscString As String
+        Public Property SortDescString As String
+        Public Property SrotString As SrotStrings
+    End Class
+
+End Namespace
