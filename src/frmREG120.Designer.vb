@@ -19,6 +19,7 @@ Partial Class frmREG120
         Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMaster = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMST062 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuMST063 = New System.Windows.Forms.ToolStripMenuItem()
         Me.stsMain = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
@@ -46,7 +47,7 @@ Partial Class frmREG120
         '
         'mnuMaster
         '
-        Me.mnuMaster.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMST062})
+        Me.mnuMaster.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMST062, Me.mnuMST063})
         Me.mnuMaster.Name = "mnuMaster"
         Me.mnuMaster.Text = "マスタ(&M)"
         '
@@ -54,6 +55,11 @@ Partial Class frmREG120
         '
         Me.mnuMST062.Name = "mnuMST062"
         Me.mnuMST062.Text = "勤務シフトマスタメンテナンス"
+        '
+        'mnuMST063
+        '
+        Me.mnuMST063.Name = "mnuMST063"
+        Me.mnuMST063.Text = "予定種別マスタメンテナンス"
         '
         'stsMain
         '
@@ -114,6 +120,7 @@ Partial Class frmREG120
     Friend WithEvents txtSearch As System.Windows.Forms.TextBox
     Friend WithEvents mnuMaster As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMST062 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMST063 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -33,6 +33,10 @@ Public Class frmREG120
         P_subShowChild(New frmMST062)
     End Sub
 
+    Private Sub mnuMST063_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMST063.Click
+        P_subShowChild(New frmMST063)
+    End Sub
+
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub

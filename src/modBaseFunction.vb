@@ -123,6 +123,55 @@ Module modBaseFunction
         Return True
     End Function
 
+    ''' <summary>数値入力の列にする</summary>
+    Public Function G_fncSetNumberEditor(ByVal eshSheet As Sheet, ByVal intCol As Integer, ByVal intDigits As Integer, ByVal intDecimals As Integer,
+                                         ByVal decMinValue As Decimal, ByVal decMaxValue As Decimal) As Boolean
+        Dim objEditor As New NumberEditor
+        objEditor.MinValue = decMinValue
+        objEditor.MaxValue = decMaxValue
+        objEditor.Format = New NumberFormat(New String("#"c, Math.Max(intDigits - 1, 0)) & "0" &
+                                            If(intDecimals > 0, "." & New String("0"c, intDecimals), ""), "", "", "-", "", "", "")
+        objEditor.DisplayFormat = objEditor.Format
+        eshSheet.Columns(intCol).Editor = objEditor
+        eshSheet.Columns(intCol).ImeMode = ImeMode.Disable
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' 選択リストの列にする：SAT004のKIND_CDの行をOUT_ORDER順に、VALUE1を表示、FLG_IDを値とする。
+    ''' </summary>
+    ''' <param name="intDropDownRows">リストの表示行数</param>
+    ''' <param name="blnEditable">リスト外の入力を許す</param>
+    ''' <param name="blnAddBlank">先頭に空の項目を置く（選択を消せる）</param>
+    Public Function G_fncSetSuperiorComboEditor(ByVal eshSheet As Sheet, ByVal intCol As Integer, ByVal intDropDownRows As Integer,
+                                                ByVal strKindCd As String, ByVal blnEditable As Boolean,
+                                                ByVal enmImeMode As ImeMode, ByVal blnAddBlank As Boolean) As Boolean
+        Dim objEditor As New SuperiorComboEditor
+        objEditor.Editable = blnEditable
+        If blnAddBlank Then objEditor.Items.Add(String.Empty)
+        Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader(
+                "SELECT FLG_ID, VALUE1 FROM SAT004 WHERE KIND_CD = @p0 ORDER BY OUT_ORDER, FLG_ID", strKindCd)
+            Do While dbReader.Read
+                objEditor.Items.Add(New ComboItem(dbReader("VALUE1").ToString, dbReader("FLG_ID")))
+            Loop
+        End Using
+        eshSheet.Columns(intCol).Editor = objEditor
+        eshSheet.Columns(intCol).ImeMode = enmImeMode
+        Return True
+    End Function
+
+    ''' <summary>選択リストのセルで、表示名の項目を選ぶ</summary>
+    Public Function G_fncSetSupComboValue(ByVal objCell As Cell, ByVal strText As String) As Boolean
+        objCell.Text = strText
+        Return True
+    End Function
+
+    ''' <summary>選択リストのセルで選ばれた項目の値または表示名</summary>
+    Public Function G_fncGetSupComboValue(ByVal objCell As Cell, ByVal enmMember As TargetMember) As Object
+        If enmMember = TargetMember.Text Then Return objCell.Text
+        Return objCell.Value
+    End Function
+
     ''' <summary>メイン画面のステータス表示を設定する</summary>
     Public Function G_fncSetStatusLabel(ByVal strMsg As String) As Boolean
         For Each objForm As Form In Application.OpenForms
