@@ -20,6 +20,8 @@ Partial Class frmREG120
         Me.mnuMaster = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMST062 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMST063 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRegist = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREG121 = New System.Windows.Forms.ToolStripMenuItem()
         Me.stsMain = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
@@ -31,7 +33,7 @@ Partial Class frmREG120
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuMaster})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuMaster, Me.mnuRegist})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
@@ -60,6 +62,17 @@ Partial Class frmREG120
         '
         Me.mnuMST063.Name = "mnuMST063"
         Me.mnuMST063.Text = "予定種別マスタメンテナンス"
+        '
+        'mnuRegist
+        '
+        Me.mnuRegist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREG121})
+        Me.mnuRegist.Name = "mnuRegist"
+        Me.mnuRegist.Text = "登録(&R)"
+        '
+        'mnuREG121
+        '
+        Me.mnuREG121.Name = "mnuREG121"
+        Me.mnuREG121.Text = "勤務時間登録"
         '
         'stsMain
         '
@@ -121,6 +134,8 @@ Partial Class frmREG120
     Friend WithEvents mnuMaster As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMST062 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuMST063 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRegist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREG121 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -37,6 +37,10 @@ Public Class frmREG120
         P_subShowChild(New frmMST063)
     End Sub
 
+    Private Sub mnuREG121_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREG121.Click
+        P_subShowChild(New frmREG121)
+    End Sub
+
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub

@@ -1039,7 +1039,7 @@ Next_Data:
 
                     If eshSheet(i, j + LIST_ROW_NO.WORK_START1).Value Is Nothing OrElse _
                        eshSheet(i, j + LIST_ROW_NO.WORK_END1).Value Is Nothing Then
-                        P_fncListEntryCheck("ROW") = j
+                        P_fncListEntryCheck.Item("ROW") = j
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "入力してください。")
                         P_fncListEntryCheck.Add("BUTTONS", CInt(MsgBoxStyle.Exclamation))
@@ -1057,7 +1057,7 @@ Next_Data:
                     If eshSheet(i, j + LIST_ROW_NO.WORK_START2).Value Is Nothing OrElse _
                        eshSheet(i, j + LIST_ROW_NO.WORK_END2).Value Is Nothing Then
                         ' Points the error at the shift 2 cell (block offset 3).
-                        P_fncListEntryCheck("ROW") = j + LIST_ROW_NO.WORK_SHIFT2
+                        P_fncListEntryCheck.Item("ROW") = j + LIST_ROW_NO.WORK_SHIFT2
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "入力してください。")
                         P_fncListEntryCheck.Add("BUTTONS", CInt(MsgBoxStyle.Exclamation))
@@ -1067,7 +1067,7 @@ Next_Data:
 
                     ' The same shift code in both slots is rejected.
                     If strStF.CompareTo(strStT) = 0 Then
-                        P_fncListEntryCheck("ROW") = j
+                        P_fncListEntryCheck.Item("ROW") = j
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "が誤っています。")
                         P_fncListEntryCheck.Add("BUTTONS", CInt(MsgBoxStyle.Exclamation))
@@ -1080,7 +1080,7 @@ Next_Data:
                     dtTimeT = UtilDate.ToDate(dtPrm.AddDays(i).ToString("yyyy/MM/dd") & " " & eshSheet(i, j + LIST_ROW_NO.WORK_START2).Text)
 
                     If dtTimeF.CompareTo(dtTimeT) > 0 Then
-                        P_fncListEntryCheck("ROW") = j
+                        P_fncListEntryCheck.Item("ROW") = j
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "日付が正しくありません。")
                         P_fncListEntryCheck.Add("BUTTONS", CInt(MsgBoxStyle.Exclamation))
@@ -1089,7 +1089,7 @@ Next_Data:
                     End If
                 Next
             Next
-            P_fncListEntryCheck("ERR") = False
+            P_fncListEntryCheck.Item("ERR") = False
         Catch ex As Exception
             Throw
         End Try

@@ -182,6 +182,75 @@ Module modBaseFunction
 
 #End Region
 
+#Region "入力コントロール"
+
+    ''' <summary>
+    ''' 入力コントロールを空にする（フォームまたはコンテナの中すべて）。Tagがコード桁（CODE_DIGIT）の名前の
+    ''' テキストボックスはその桁数を最大長とし、同じTagの名称ラベルも空にする。
+    ''' </summary>
+    Public Function G_fncClearControl(ByVal objParent As Control) As Boolean
+        For Each objControl As Control In objParent.Controls
+            Dim strTag As String = If(objControl.Tag, String.Empty).ToString
+            Dim blnCode As Boolean = strTag <> String.Empty AndAlso [Enum].IsDefined(GetType(CODE_DIGIT), strTag)
+            If TypeOf objControl Is TORVAVIK.Win.Controls.DateEx Then
+                CType(objControl, TORVAVIK.Win.Controls.DateEx).Value = Nothing
+            ElseIf TypeOf objControl Is TextBoxBase Then
+                objControl.Text = String.Empty
+                If blnCode Then CType(objControl, TextBoxBase).MaxLength = CInt([Enum].Parse(GetType(CODE_DIGIT), strTag))
+            ElseIf TypeOf objControl Is ComboBox Then
+                CType(objControl, ComboBox).SelectedIndex = -1
+                objControl.Text = String.Empty
+            ElseIf TypeOf objControl Is CheckBox Then
+                CType(objControl, CheckBox).Checked = False
+            ElseIf TypeOf objControl Is RadioButton Then
+                CType(objControl, RadioButton).Checked = False
+            ElseIf TypeOf objControl Is Label Then
+                If blnCode Then objControl.Text = String.Empty
+            ElseIf Not TypeOf objControl Is Sheet Then
+                G_fncClearControl(objControl)
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>入力コントロールの設定（0:任意入力 1:必須入力 2:入力不可）</summary>
+    Public Function G_fncSetInputManConfig(ByVal objControl As Control, ByVal intMode As Integer) As Boolean
+        objControl.Enabled = (intMode <> 2)
+        Select Case intMode
+            Case 1 : objControl.BackColor = G_stcUserInfo.objSheetNeedColor
+            Case 2 : objControl.BackColor = G_stcUserInfo.objSheetDisabledBackColor
+            Case Else : objControl.BackColor = SystemColors.Window
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>マスタのコードと名称を返すSQL（CODE, NAME）。USER:BMT001 SECTION:BMT002 GROUP:BMT060</summary>
+    Friend Function G_fncMasterSql(ByVal intMasterNo As Integer) As String
+        Select Case intMasterNo
+            Case MASTER_NO.USER : Return "SELECT USER_CD AS CODE, USER_NM AS NAME FROM BMT001 WHERE DEL_FLG = 0"
+            Case MASTER_NO.SECTION : Return "SELECT SECTION_CD AS CODE, SECTION_NM AS NAME FROM BMT002 WHERE DEL_FLG = 0"
+            Case MASTER_NO.GROUP : Return "SELECT GROUP_CD AS CODE, GROUP_NM AS NAME FROM BMT060 WHERE DEL_FLG = 0"
+        End Select
+        Throw New ArgumentException(intMasterNo.ToString)
+    End Function
+
+    ''' <summary>
+    ''' コントロールに入力されたコードの名称。空のコードは空、無いコードは「(項目名)が存在しません。」を
+    ''' 表示して（項目名が空の時は表示せず）空を返す。
+    ''' </summary>
+    Public Function G_fncCodeToName(ByVal intMasterNo As Integer, ByVal objControl As Control, ByVal strCaption As String,
+                                    ByVal strCondition As String) As String
+        If objControl.Text = String.Empty Then Return String.Empty
+        Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader(
+                "SELECT * FROM (" & G_fncMasterSql(intMasterNo) & ") AS MST WHERE CODE = @p0", objControl.Text)
+            If dbReader.Read Then Return dbReader("NAME").ToString
+        End Using
+        If strCaption <> String.Empty Then G_fncMsgBox(strCaption & "が" & G_MSG_CD_W0008, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+        Return String.Empty
+    End Function
+
+#End Region
+
 #Region "Excel出力"
 
     ''' <summary>マスタ一覧のExcel出力（列見出しと全行）</summary>

@@ -8,6 +8,7 @@ Public Class StartupTests
     Public Sub CreateCalendar_AddsEachDayOnceWithWeekdayKindsAndKeepsExistingDays()
         TestDb.Open()
         Dim intYear As Integer = Date.Today.Year
+        TestDb.Exec("DELETE FROM BMT012")
         TestDb.Exec("INSERT INTO BMT012 (HOLIDAY, KIND_ID, MEMO) VALUES (@p0, 4, 'keep')", New Date(intYear, 1, 5))
 
         G_fncCreateCalendar()

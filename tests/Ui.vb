@@ -10,6 +10,8 @@ Friend Module Ui
     Friend ReadOnly Messages As New List(Of String)
     Friend ReadOnly Replies As New Queue(Of DialogResult)
     Friend NextColor As Color = Color.Empty
+    ''' <summary>The code the next code picker (frmLST000) chooses; Nothing closes it.</summary>
+    Friend PickCode As String
     Private WithEvents P_objTimer As Timer
 
     ''' <summary>Starts answering dialogs: each message box takes the next reply (OK when none is queued).</summary>
@@ -17,6 +19,7 @@ Friend Module Ui
         Messages.Clear()
         Replies.Clear()
         NextColor = Color.Empty
+        PickCode = Nothing
         If P_objTimer Is Nothing Then P_objTimer = New Timer With {.Interval = 30}
         P_objTimer.Start()
     End Sub
@@ -28,6 +31,17 @@ Friend Module Ui
                 objForm.Tag = "answered"
                 Messages.Add(CStr(objType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objForm)))
                 objForm.DialogResult = If(Replies.Count > 0, Replies.Dequeue(), DialogResult.OK)
+            ElseIf TypeOf objForm Is QuaneNo.frmLST000 AndAlso objForm.Visible AndAlso objForm.Tag Is Nothing Then
+                objForm.Tag = "answered"
+                Dim frmPicker As QuaneNo.frmLST000 = CType(objForm, QuaneNo.frmLST000)
+                Messages.Add(frmPicker.Text & ":" & String.Join(",", frmPicker.lstList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+                Dim objItem As ListViewItem = frmPicker.lstList.Items.Cast(Of ListViewItem).FirstOrDefault(Function(i) i.Text = PickCode)
+                If objItem Is Nothing Then
+                    frmPicker.btnClose.PerformClick()
+                Else
+                    objItem.Selected = True
+                    frmPicker.btnOk.PerformClick()
+                End If
             ElseIf objType.Name = "DialogForm" AndAlso objForm.Visible AndAlso objForm.Tag Is Nothing Then
                 objForm.Tag = "answered"
                 Dim objDialog As ColorDialog = TryCast(objType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objForm), ColorDialog)
@@ -54,6 +68,11 @@ Friend Module Ui
         Dim objMethod As MethodInfo = objControl.GetType.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance)
         objMethod.Invoke(objControl, New Object() {objArgs})
         Pump()
+    End Sub
+
+    ''' <summary>Leaves a box: its Validating runs as when the focus moves on.</summary>
+    Friend Sub Leave(ByVal objControl As Control)
+        P_subInvoke(objControl, "OnValidating", New System.ComponentModel.CancelEventArgs)
     End Sub
 
     Friend Sub Key(ByVal objControl As Control, ByVal enmKey As Keys)

@@ -8,6 +8,10 @@ Namespace TORVAVIK.Win.Controls
         Public Enum SrotStrings
             Arrow = 0
             表示文字列
+            Display
+            [String]
+            None
+            UpDown
         End Enum
 
         Public Property SortAscString As String
