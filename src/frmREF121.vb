@@ -163,6 +163,8 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                 AddHandler eshList(lngI).Scroll, AddressOf eshList_Scroll
                 Controls.Add(eshList(lngI))
             Next
+            ' Lays out the labels and sheets built above; the Resize during InitializeComponent came before them.
+            OnResize(EventArgs.Empty)
         Catch ex As Exception
             Throw
         End Try
@@ -508,6 +510,19 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                 If P_dtDispDay.CompareTo(New Date(idaDispDay.Value.Year, idaDispDay.Value.Month, 1)) = 0 Then Exit Sub
                 P_fncDisp(False)
             End If
+        Catch ex As Exception
+            MsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, vbCritical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 表示日付エンター処理
+    ''' </summary>
+    Private Sub idaDispDay_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            ' Captured on entry so Validating can tell whether the month changed.
+            P_dtDispDay = Nothing
+            If idaDispDay.Value IsNot Nothing Then P_dtDispDay = New Date(idaDispDay.Value.Year, idaDispDay.Value.Month, 1)
         Catch ex As Exception
             MsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, vbCritical, My.Application.Info.Title)
         End Try

@@ -22,6 +22,9 @@ Partial Class frmREG120
         Me.mnuMST063 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRegist = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREG121 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRefer = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREF121Month = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREF121Holiday = New System.Windows.Forms.ToolStripMenuItem()
         Me.stsMain = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
@@ -33,7 +36,7 @@ Partial Class frmREG120
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuMaster, Me.mnuRegist})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuMaster, Me.mnuRegist, Me.mnuRefer})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuFile
@@ -73,6 +76,22 @@ Partial Class frmREG120
         '
         Me.mnuREG121.Name = "mnuREG121"
         Me.mnuREG121.Text = "勤務時間登録"
+        '
+        'mnuRefer
+        '
+        Me.mnuRefer.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREF121Month, Me.mnuREF121Holiday})
+        Me.mnuRefer.Name = "mnuRefer"
+        Me.mnuRefer.Text = "参照(&V)"
+        '
+        'mnuREF121Month
+        '
+        Me.mnuREF121Month.Name = "mnuREF121Month"
+        Me.mnuREF121Month.Text = "個人予定（月表示）"
+        '
+        'mnuREF121Holiday
+        '
+        Me.mnuREF121Holiday.Name = "mnuREF121Holiday"
+        Me.mnuREF121Holiday.Text = "個人休暇カレンダー"
         '
         'stsMain
         '
@@ -136,6 +155,9 @@ Partial Class frmREG120
     Friend WithEvents mnuMST063 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuRegist As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREG121 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRefer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREF121Month As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREF121Holiday As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -41,6 +41,14 @@ Public Class frmREG120
         P_subShowChild(New frmREG121)
     End Sub
 
+    Private Sub mnuREF121Month_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREF121Month.Click
+        P_subShowChild(New frmREF121(FORM_TYPE.MONTH))
+    End Sub
+
+    Private Sub mnuREF121Holiday_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREF121Holiday.Click
+        P_subShowChild(New frmREF121(FORM_TYPE.HOLIDAY))
+    End Sub
+
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub

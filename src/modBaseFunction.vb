@@ -213,6 +213,33 @@ Module modBaseFunction
         Return True
     End Function
 
+    ''' <summary>
+    ''' 必須入力チェック：空なら「(項目名)を入力してください。」、コードチェックでは同じTagの名称ラベルが
+    ''' 空（コードが無い）なら「(項目名)が存在しません。」を表示し、コントロールへ移動してFalseを返す。
+    ''' </summary>
+    ''' <param name="blnNeed">必須入力</param>
+    ''' <param name="blnCodeCheck">コードの存在チェック</param>
+    Public Function G_fncNeedCheck(ByVal objControl As Control, ByVal strCaption As String, ByVal blnNeed As Boolean,
+                                   ByVal objFrom As Object, ByVal objTo As Object, ByVal blnCodeCheck As Boolean,
+                                   ByVal blnMessageOnly As Boolean) As Boolean
+        Dim blnEmpty As Boolean = objControl.Text = String.Empty
+        If TypeOf objControl Is TORVAVIK.Win.Controls.DateEx Then blnEmpty = CType(objControl, TORVAVIK.Win.Controls.DateEx).Value Is Nothing
+        Dim strMsg As String = String.Empty
+        If blnNeed AndAlso blnEmpty Then
+            strMsg = strCaption & G_MSG_CD_W0001
+        ElseIf blnCodeCheck AndAlso Not blnEmpty AndAlso objControl.Tag IsNot Nothing AndAlso objControl.Parent IsNot Nothing Then
+            For Each objLabel As Control In objControl.Parent.Controls
+                If TypeOf objLabel Is Label AndAlso objControl.Tag.Equals(objLabel.Tag) AndAlso objLabel.Text = String.Empty Then
+                    strMsg = strCaption & "が" & G_MSG_CD_W0008
+                End If
+            Next
+        End If
+        If strMsg = String.Empty Then Return True
+        G_fncMsgBox(strMsg, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+        objControl.Focus()
+        Return False
+    End Function
+
     ''' <summary>入力コントロールの設定（0:任意入力 1:必須入力 2:入力不可）</summary>
     Public Function G_fncSetInputManConfig(ByVal objControl As Control, ByVal intMode As Integer) As Boolean
         objControl.Enabled = (intMode <> 2)

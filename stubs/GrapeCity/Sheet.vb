@@ -308,6 +308,7 @@ Namespace GrapeCity.Win.ElTabelle
 
         ''' <summary>Makes a column as wide as its widest text.</summary>
         Public Sub AutofitColumnWidth(ByVal intColumn As Integer)
+            If intColumn >= MaxColumns Then Exit Sub
             Dim intWidth As Integer = 16
             For Each objRow As Row In RowList
                 intWidth = Math.Max(intWidth, TextRenderer.MeasureText(objRow.Cells(intColumn).Text, Font).Width + 6)
