@@ -22,10 +22,10 @@ Partial Class frmREF122
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmREF122))
         Me.btnRevMonth = New System.Windows.Forms.Button()
         Me.btnForwardDay = New System.Windows.Forms.Button()
-        Me.idaDispDay = New ISJ.Win.Controls.DateEx()
+        Me.idaDispDay = New TORVAVIK.Win.Controls.DateEx()
         Me.btnRevDay = New System.Windows.Forms.Button()
         Me.btnForwardMonth = New System.Windows.Forms.Button()
-        Me.eshList = New ISJ.Win.Controls.SheetEx()
+        Me.eshList = New TORVAVIK.Win.Controls.SheetEx()
         Me.pnlRunButton = New System.Windows.Forms.Panel()
         Me.btnBack = New System.Windows.Forms.Button()
         Me.btnOutput = New System.Windows.Forms.Button()
@@ -39,9 +39,9 @@ Partial Class frmREF122
         Me.btnClear = New System.Windows.Forms.Button()
         Me.btnReg = New System.Windows.Forms.Button()
         Me.btnExcelOutput = New System.Windows.Forms.Button()
-        Me.iedGroupCd = New ISJ.Win.Controls.EditEx()
+        Me.iedGroupCd = New TORVAVIK.Win.Controls.EditEx()
         Me.btnGroupCd = New System.Windows.Forms.Button()
-        Me.lblGroupNm = New ISJ.Win.Controls.LabelEx()
+        Me.lblGroupNm = New TORVAVIK.Win.Controls.LabelEx()
         Me.pnlNote = New System.Windows.Forms.Panel()
         CType(Me.idaDispDay, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.eshList, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -112,7 +112,7 @@ Partial Class frmREF122
         Me.eshList.Size = New System.Drawing.Size(988, 492)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = ISJ.Win.Controls.SheetEx.SrotStrings.String
+        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.String
         Me.eshList.TabIndex = 8
         '
         'pnlRunButton
@@ -440,10 +440,10 @@ Partial Class frmREF122
     End Sub
     Friend WithEvents btnRevMonth As System.Windows.Forms.Button
     Friend WithEvents btnForwardDay As System.Windows.Forms.Button
-    Friend WithEvents idaDispDay As ISJ.Win.Controls.DateEx
+    Friend WithEvents idaDispDay As TORVAVIK.Win.Controls.DateEx
     Friend WithEvents btnRevDay As System.Windows.Forms.Button
     Friend WithEvents btnForwardMonth As System.Windows.Forms.Button
-    Friend WithEvents eshList As ISJ.Win.Controls.SheetEx
+    Friend WithEvents eshList As TORVAVIK.Win.Controls.SheetEx
     Friend WithEvents pnlRunButton As System.Windows.Forms.Panel
     Friend WithEvents btnBack As System.Windows.Forms.Button
     Friend WithEvents btnOutput As System.Windows.Forms.Button
@@ -457,8 +457,8 @@ Partial Class frmREF122
     Friend WithEvents btnClear As System.Windows.Forms.Button
     Friend WithEvents btnReg As System.Windows.Forms.Button
     Friend WithEvents btnExcelOutput As System.Windows.Forms.Button
-    Friend WithEvents iedGroupCd As ISJ.Win.Controls.EditEx
+    Friend WithEvents iedGroupCd As TORVAVIK.Win.Controls.EditEx
     Friend WithEvents btnGroupCd As System.Windows.Forms.Button
-    Friend WithEvents lblGroupNm As ISJ.Win.Controls.LabelEx
+    Friend WithEvents lblGroupNm As TORVAVIK.Win.Controls.LabelEx
     Friend WithEvents pnlNote As System.Windows.Forms.Panel
 End Class

@@ -4,8 +4,9 @@ Imports System.Text
 
 
 Imports GrapeCity.Win.ElTabelle		                                    '//エルシート用
-Imports ISJ.Common
-Imports ISJ.Common.Utility
+Imports TORVAVIK.Common
+Imports TORVAVIK.Common.Utility
+Imports TORVAVIK.Win
 
 ''' <summary>
 ''' One week of schedules per member. Column 0 holds the name, columns 1 to 7 the days, and hidden

@@ -25,6 +25,7 @@ Partial Class frmREG120
         Me.mnuRefer = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF121Month = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF121Holiday = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREF122 = New System.Windows.Forms.ToolStripMenuItem()
         Me.stsMain = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
@@ -79,7 +80,7 @@ Partial Class frmREG120
         '
         'mnuRefer
         '
-        Me.mnuRefer.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREF121Month, Me.mnuREF121Holiday})
+        Me.mnuRefer.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREF121Month, Me.mnuREF122, Me.mnuREF121Holiday})
         Me.mnuRefer.Name = "mnuRefer"
         Me.mnuRefer.Text = "参照(&V)"
         '
@@ -87,6 +88,11 @@ Partial Class frmREG120
         '
         Me.mnuREF121Month.Name = "mnuREF121Month"
         Me.mnuREF121Month.Text = "個人予定（月表示）"
+        '
+        'mnuREF122
+        '
+        Me.mnuREF122.Name = "mnuREF122"
+        Me.mnuREF122.Text = "個人予定（週表示）"
         '
         'mnuREF121Holiday
         '
@@ -158,6 +164,7 @@ Partial Class frmREG120
     Friend WithEvents mnuRefer As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF121Month As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF121Holiday As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREF122 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

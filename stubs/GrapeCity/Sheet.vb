@@ -49,6 +49,9 @@ Namespace GrapeCity.Win.ElTabelle
             AddHandler P_objHScroll.ValueChanged, Sub() P_subScrollTo(P_objHScroll.Value, P_objVScroll.Value)
             Controls.Add(P_objVScroll)
             Controls.Add(P_objHScroll)
+            ' A new sheet starts with 10 columns and 10 rows, as when the designer saved no sheet data.
+            MaxColumns = 10
+            MaxRows = 10
         End Sub
 
 #Region "Properties"
@@ -273,8 +276,8 @@ Namespace GrapeCity.Win.ElTabelle
                 If intCol >= MaxColumns OrElse intRow >= MaxRows Then Continue For
                 Dim objCell As Cell = Me(intCol, intRow)
                 If (enmMode And DataTransferMode.Format) <> 0 Then
-                    objCell.BackColor = objSource(i).BackColor
-                    objCell.ForeColor = objSource(i).ForeColor
+                    objCell.BackColor = objSource(i).OwnBackColor
+                    objCell.ForeColor = objSource(i).OwnForeColor
                     objCell.Editor = objSource(i).Editor
                     objCell.Font = objSource(i).Font
                 End If
@@ -773,10 +776,10 @@ Namespace GrapeCity.Win.ElTabelle
             If Not Enabled OrElse Not objColumn.Enabled Then
                 objBack = P_fncFirstColor(objRow.DisabledBackColor, objColumn.DisabledBackColor, DisabledBackColor)
                 objFore = P_fncFirstColor(objRow.DisabledForeColor, DisabledForeColor)
-                If Enabled Then objBack = P_fncFirstColor(objCell.BackColor, objBack) : objFore = P_fncFirstColor(objCell.ForeColor, objFore)
+                If Enabled Then objBack = P_fncFirstColor(objCell.OwnBackColor, objBack) : objFore = P_fncFirstColor(objCell.OwnForeColor, objFore)
             Else
-                objBack = P_fncFirstColor(objCell.BackColor, objRow.BackColor, objColumn.BackColor, BackColor)
-                objFore = P_fncFirstColor(objCell.ForeColor, objRow.ForeColor, objColumn.ForeColor, ForeColor)
+                objBack = objCell.BackColor
+                objFore = objCell.ForeColor
             End If
             Using objBrush As New SolidBrush(objBack)
                 g.FillRectangle(objBrush, objRect)

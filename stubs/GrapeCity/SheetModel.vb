@@ -15,6 +15,19 @@ Namespace GrapeCity.Win.ElTabelle
         Private P_objFont As Font
         Private P_enmAlignHorizontal As AlignHorizontal
         Private P_enmAlignVertical As AlignVertical
+        ''' <summary>The colours set on the cell itself; Empty when it takes them from its row or column.</summary>
+        Friend ReadOnly Property OwnBackColor As Color
+            Get
+                Return P_objBackColor
+            End Get
+        End Property
+
+        Friend ReadOnly Property OwnForeColor As Color
+            Get
+                Return P_objForeColor
+            End Get
+        End Property
+
         ''' <summary>Left, top, right and bottom lines.</summary>
         Friend ReadOnly BorderLines(3) As BorderLine
 
@@ -68,9 +81,13 @@ Namespace GrapeCity.Win.ElTabelle
             End Set
         End Property
 
+        ''' <summary>The colour the cell shows: its own, else its row's, else its column's, else the sheet's.</summary>
         Public Property BackColor As Color
             Get
-                Return P_objBackColor
+                If Not P_objBackColor.IsEmpty Then Return P_objBackColor
+                If Not P_objRow.BackColor.IsEmpty Then Return P_objRow.BackColor
+                If Not P_objSheet.Columns(P_intColumn).BackColor.IsEmpty Then Return P_objSheet.Columns(P_intColumn).BackColor
+                Return P_objSheet.BackColor
             End Get
             Set(ByVal objColor As Color)
                 P_objBackColor = objColor
@@ -80,7 +97,10 @@ Namespace GrapeCity.Win.ElTabelle
 
         Public Property ForeColor As Color
             Get
-                Return P_objForeColor
+                If Not P_objForeColor.IsEmpty Then Return P_objForeColor
+                If Not P_objRow.ForeColor.IsEmpty Then Return P_objRow.ForeColor
+                If Not P_objSheet.Columns(P_intColumn).ForeColor.IsEmpty Then Return P_objSheet.Columns(P_intColumn).ForeColor
+                Return P_objSheet.ForeColor
             End Get
             Set(ByVal objColor As Color)
                 P_objForeColor = objColor
