@@ -517,6 +517,189 @@ Public Class frmREF123
     End Function
 #End Region
 
+#Region "一覧表示 - P_fncDisp"
+
+    '*********************************************************************************
+    ' 機能      :  一覧表示（担当者ごとに１行、１時間を TIME_SPLIT 列に分けて勤務時間と予定を表示する）
+    ' 返り値    :  True:正常
+    ' 機能説明  :  ワークグループ指定時はそのメンバー、未指定時は全担当者を表示する
+    ' 備考      :  
+    '*********************************************************************************
+    Private Function P_fncDisp() As Boolean
+
+        Dim strSql As StringBuilder
+        Dim dtDay As Date
+        Dim intRow As Integer
+        Dim intCol As Integer
+        Dim objRows As New Dictionary(Of String, Integer)
+        Dim objNames As New Dictionary(Of String, String)
+
+        Try
+            If G_stcScInfo.objTip IsNot Nothing Then G_stcScInfo.objTip.CloseTip()
+
+            '日付空の場合
+            If IsNothing(idaDispDay.Value) Then
+                eshList.MaxRows = 0
+                Call G_fncMsgBox("日付を入力してください。", _
+                                 MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, _
+                                 My.Application.Info.Title)
+                idaDispDay.Focus()
+                Exit Function
+            End If
+
+            Cursor = Cursors.WaitCursor
+            eshList.Redraw = False
+
+            dtDay = idaDispDay.Value.Date
+            ' Load and idaDispDay_Validating compare against these, so the same day is not read again.
+            G_stcScInfo.datDate = dtDay
+            datDispDay = dtDay
+
+            '列・見出しの設定
+            eshList.MaxColumns = 0
+            eshList.MaxRows = 0
+            eshList.MaxColumns = START_COL + TIME_SPLIT * P_intMaxCol
+            eshList.RowHeaders.Visible = False
+            eshList.FreezeColumns = START_COL
+            eshList.ColumnHeaders(0).Value = "氏　名"
+            eshList.ColumnHeaders(1).Value = "開始"
+            eshList.ColumnHeaders(2).Value = "終了"
+            eshList.Columns(0).Width = 110
+            eshList.Columns(1).Width = 44
+            eshList.Columns(2).Width = 44
+            For intCol = START_COL To eshList.MaxColumns - 1
+                eshList.Columns(intCol).Width = 12
+                If (intCol - START_COL) Mod TIME_SPLIT = 0 Then
+                    eshList.ColumnHeaders.Merge(New Range(intCol, 0, intCol + TIME_SPLIT - 1, 0))
+                    eshList.ColumnHeaders(intCol).Value = String.Format("{0:00}", (intCol - START_COL) \ TIME_SPLIT)
+                End If
+            Next
+
+            '担当者と勤務時間を取得
+            strSql = New StringBuilder
+            strSql.Append(vbCrLf).Append("SELECT")
+            strSql.Append(vbCrLf).Append("     BMT001.USER_CD")
+            strSql.Append(vbCrLf).Append("    ,BMT001.USER_NM")
+            strSql.Append(vbCrLf).Append("    ,BDT121.WORK_START1")
+            strSql.Append(vbCrLf).Append("    ,BDT121.WORK_END1")
+            strSql.Append(vbCrLf).Append("    ,BDT121.WORK_START2")
+            strSql.Append(vbCrLf).Append("    ,BDT121.WORK_END2")
+            strSql.Append(vbCrLf).Append("FROM BMT001")
+            strSql.Append(vbCrLf).Append("LEFT JOIN")
+            strSql.Append(vbCrLf).Append("(")
+            strSql.Append(vbCrLf).Append("    SELECT * FROM BDT121")
+            strSql.Append(vbCrLf).Append("    WHERE WORK_DT = @p0")
+            strSql.Append(vbCrLf).Append(") AS BDT121")
+            strSql.Append(vbCrLf).Append("ON ( BMT001.USER_CD = BDT121.USER_CD )")
+            strSql.Append(vbCrLf).Append("WHERE BMT001.DEL_FLG = 0")
+            ' With a work-group code only the group's members are listed.
+            If iedGroupCd.Text <> "" Then
+                strSql.Append(vbCrLf).Append("  AND EXISTS ( SELECT * FROM BMT061")
+                strSql.Append(vbCrLf).Append("               WHERE BMT061.GROUP_CD = @p1")
+                strSql.Append(vbCrLf).Append("                 AND BMT061.USER_CD = BMT001.USER_CD )")
+            End If
+            strSql.Append(vbCrLf).Append("ORDER BY BMT001.USER_CD")
+
+            Dim dr As Common.DbDataReader
+            dr = G_objDbClient.ExecuteReader(strSql.ToString, dtDay, iedGroupCd.Text)
+            Try
+                While dr.Read
+                    intRow = eshList.MaxRows
+                    eshList.MaxRows = intRow + 1
+                    objRows(dr("USER_CD").ToString) = intRow
+                    objNames(dr("USER_CD").ToString) = dr("USER_NM").ToString
+                    eshList(0, intRow).Text = dr("USER_NM").ToString
+                    eshList(1, intRow).Text = dr("WORK_START1").ToString
+                    ' The end shown is the second period's end when there is one.
+                    eshList(2, intRow).Text = IIf(dr("WORK_END2").ToString <> "", dr("WORK_END2"), dr("WORK_END1")).ToString
+
+                    '勤務時間を塗る
+                    For Each strPeriod As String In New String() {"1", "2"}
+                        If dr("WORK_START" & strPeriod).ToString = "" OrElse dr("WORK_END" & strPeriod).ToString = "" Then Continue For
+                        For intCol = Math.Max(P_fncTimeCol(dr("WORK_START" & strPeriod).ToString, 0, P_bytStartCode), START_COL) To _
+                                     Math.Min(P_fncTimeCol(dr("WORK_END" & strPeriod).ToString, 1, P_bytEndCode), eshList.MaxColumns - 1)
+                            eshList(intCol, intRow).BackColor = lblWorkTimeColor.BackColor
+                        Next
+                    Next
+                End While
+            Finally
+                If dr IsNot Nothing Then dr.Dispose()
+            End Try
+
+            ReDim P_stcData(eshList.MaxColumns - 1, Math.Max(eshList.MaxRows - 1, 0))
+
+            '予定を取得
+            strSql = New StringBuilder
+            strSql.Append(vbCrLf).Append("SELECT")
+            strSql.Append(vbCrLf).Append("     BDT122.USER_CD")
+            strSql.Append(vbCrLf).Append("    ,BDT122.PLAN_START")
+            strSql.Append(vbCrLf).Append("    ,BDT122.PLAN_END")
+            strSql.Append(vbCrLf).Append("    ,BDT122.CONTENTS")
+            strSql.Append(vbCrLf).Append("    ,BDT122.SUPPLEMENT")
+            strSql.Append(vbCrLf).Append("    ,BMT063.WORK_KIND_NM")
+            strSql.Append(vbCrLf).Append("    ,BMT063.DISP_COLOR")
+            strSql.Append(vbCrLf).Append("    ,BMT063.DISP_FCOLOR")
+            strSql.Append(vbCrLf).Append("FROM BDT122")
+            strSql.Append(vbCrLf).Append("LEFT JOIN BMT063")
+            strSql.Append(vbCrLf).Append("ON ( BDT122.WORK_KIND_CD = BMT063.WORK_KIND_CD )")
+            strSql.Append(vbCrLf).Append("WHERE BDT122.PLAN_DT = @p0")
+            strSql.Append(vbCrLf).Append("ORDER BY BDT122.USER_CD, BDT122.PLAN_START, BDT122.DETAIL_NO")
+
+            dr = G_objDbClient.ExecuteReader(strSql.ToString, dtDay)
+            Try
+                While dr.Read
+                    If Not objRows.ContainsKey(dr("USER_CD").ToString) Then Continue While
+                    intRow = objRows(dr("USER_CD").ToString)
+
+                    Dim strStart As String = TORVAVIK.Common.Utility.UtilDate.ToDate(dr("PLAN_START")).ToString("HH:mm")
+                    Dim strEnd As String = TORVAVIK.Common.Utility.UtilDate.ToDate(dr("PLAN_END")).ToString("HH:mm")
+                    Dim intStart As Integer = Math.Min(Math.Max(P_fncTimeCol(strStart, 0, P_bytStartCode), START_COL), eshList.MaxColumns - 1)
+                    Dim intEnd As Integer = Math.Min(Math.Max(P_fncTimeCol(strEnd, 1, P_bytEndCode), intStart), eshList.MaxColumns - 1)
+                    ' A plan that ends on the next day runs to the last column.
+                    If TORVAVIK.Common.Utility.UtilDate.ToDate(dr("PLAN_END")).Date > dtDay Then intEnd = eshList.MaxColumns - 1
+
+                    eshList.Merge(New Range(intStart, intRow, intEnd, intRow))
+                    eshList(intStart, intRow).Text = dr("CONTENTS").ToString
+                    For intCol = intStart To intEnd
+                        eshList(intCol, intRow).BackColor = ColorTranslator.FromWin32(dr("DISP_COLOR") & "")
+                        eshList(intCol, intRow).ForeColor = ColorTranslator.FromWin32(dr("DISP_FCOLOR") & "")
+                        ' eshList_CellClick shows this tip for any cell of the bar.
+                        P_stcData(intCol, intRow).strTipCaption = objNames(dr("USER_CD").ToString)
+                        P_stcData(intCol, intRow).strTipText = "【日時】" & strStart & "-" & strEnd & vbCrLf & _
+                                                               "【種別】" & dr("WORK_KIND_NM") & vbCrLf & _
+                                                               "【内容】" & dr("CONTENTS") & vbCrLf & _
+                                                               "【補足】" & dr("SUPPLEMENT")
+                    Next
+                End While
+            Finally
+                If dr IsNot Nothing Then dr.Dispose()
+            End Try
+
+            '本日は現在時刻の列に色を付ける
+            If dtDay = G_objDbClient.Sysdate.Date Then
+                intCol = P_fncTimeCol(G_objDbClient.Sysdate.ToString("HH:mm"), 0, 1)
+                If intCol < eshList.MaxColumns Then
+                    eshList.Columns(intCol).BackColor = objNowTimeBColor
+                    eshList.Columns(intCol).ForeColor = objNowTimeFColor
+                End If
+            End If
+
+            eshList.SetBorder(New Range("*:*"), New BorderLine(G_stcUserInfo.objSheetLineColor, BorderLineStyle.Thin), Borders.All)
+            ' Opens scrolled to the morning.
+            eshList.TopLeft = New Position(START_COL + 8 * TIME_SPLIT, 0)
+
+            Return True
+
+        Catch objException As Exception
+            Throw
+        Finally
+            eshList.Redraw = True
+            Cursor = Cursors.Default
+        End Try
+    End Function
+
+#End Region
+
 #Region "時間列算出"
 
     '*********************************************************************************

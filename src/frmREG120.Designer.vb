@@ -26,6 +26,7 @@ Partial Class frmREG120
         Me.mnuREF121Month = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF121Holiday = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF122 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREF123 = New System.Windows.Forms.ToolStripMenuItem()
         Me.stsMain = New System.Windows.Forms.StatusStrip()
         Me.lblStatus = New System.Windows.Forms.ToolStripStatusLabel()
         Me.pnlSearch = New System.Windows.Forms.Panel()
@@ -80,7 +81,7 @@ Partial Class frmREG120
         '
         'mnuRefer
         '
-        Me.mnuRefer.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREF121Month, Me.mnuREF122, Me.mnuREF121Holiday})
+        Me.mnuRefer.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREF121Month, Me.mnuREF122, Me.mnuREF123, Me.mnuREF121Holiday})
         Me.mnuRefer.Name = "mnuRefer"
         Me.mnuRefer.Text = "参照(&V)"
         '
@@ -93,6 +94,11 @@ Partial Class frmREG120
         '
         Me.mnuREF122.Name = "mnuREF122"
         Me.mnuREF122.Text = "個人予定（週表示）"
+        '
+        'mnuREF123
+        '
+        Me.mnuREF123.Name = "mnuREF123"
+        Me.mnuREF123.Text = "個人予定（日表示）"
         '
         'mnuREF121Holiday
         '
@@ -165,6 +171,7 @@ Partial Class frmREG120
     Friend WithEvents mnuREF121Month As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF121Holiday As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF122 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREF123 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -49,6 +49,10 @@ Public Class frmREG120
         P_subShowChild(New frmREF122)
     End Sub
 
+    Private Sub mnuREF123_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREF123.Click
+        P_subShowChild(New frmREF123)
+    End Sub
+
     Private Sub mnuREF121Holiday_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREF121Holiday.Click
         P_subShowChild(New frmREF121(FORM_TYPE.HOLIDAY))
     End Sub

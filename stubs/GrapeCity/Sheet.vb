@@ -794,7 +794,9 @@ Namespace GrapeCity.Win.ElTabelle
                 Dim enmHAlign As AlignHorizontal = objCell.AlignHorizontal
                 If enmHAlign = AlignHorizontal.Inherit Then enmHAlign = objRow.AlignHorizontal
                 If enmHAlign = AlignHorizontal.Inherit Then enmHAlign = objColumn.AlignHorizontal
-                Dim enmFlags As TextFormatFlags = TextFormatFlags.NoPrefix Or TextFormatFlags.WordBreak
+                Dim objTextEditor As TextEditor = TryCast(objCell.EffectiveEditor, TextEditor)
+                Dim blnWrap As Boolean = strText.Contains(vbLf) OrElse (objTextEditor IsNot Nothing AndAlso (objTextEditor.MultiLine OrElse objTextEditor.WordWrap))
+                Dim enmFlags As TextFormatFlags = TextFormatFlags.NoPrefix Or If(blnWrap, TextFormatFlags.WordBreak, TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
                 enmFlags = enmFlags Or If(enmHAlign = AlignHorizontal.Center, TextFormatFlags.HorizontalCenter, If(enmHAlign = AlignHorizontal.Right, TextFormatFlags.Right, TextFormatFlags.Left))
                 enmFlags = enmFlags Or If(objCell.AlignVertical = AlignVertical.Top, TextFormatFlags.Top, If(objCell.AlignVertical = AlignVertical.Bottom, TextFormatFlags.Bottom, TextFormatFlags.VerticalCenter))
                 Dim objTextRect As New Rectangle(objRect.X + 2, objRect.Y + 1, objRect.Width - 4, objRect.Height - 2)
