@@ -22,6 +22,7 @@ Partial Class frmREG120
         Me.mnuMST063 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRegist = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREG121 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuREG122 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRefer = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF121Month = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuREF121Holiday = New System.Windows.Forms.ToolStripMenuItem()
@@ -70,7 +71,7 @@ Partial Class frmREG120
         '
         'mnuRegist
         '
-        Me.mnuRegist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREG121})
+        Me.mnuRegist.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuREG121, Me.mnuREG122})
         Me.mnuRegist.Name = "mnuRegist"
         Me.mnuRegist.Text = "登録(&R)"
         '
@@ -78,6 +79,11 @@ Partial Class frmREG120
         '
         Me.mnuREG121.Name = "mnuREG121"
         Me.mnuREG121.Text = "勤務時間登録"
+        '
+        'mnuREG122
+        '
+        Me.mnuREG122.Name = "mnuREG122"
+        Me.mnuREG122.Text = "予定登録"
         '
         'mnuRefer
         '
@@ -172,6 +178,7 @@ Partial Class frmREG120
     Friend WithEvents mnuREF121Holiday As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF122 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuREF123 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuREG122 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents stsMain As System.Windows.Forms.StatusStrip
     Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
 End Class

@@ -41,6 +41,10 @@ Public Class frmREG120
         P_subShowChild(New frmREG121)
     End Sub
 
+    Private Sub mnuREG122_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREG122.Click
+        P_subShowChild(New frmREG122)
+    End Sub
+
     Private Sub mnuREF121Month_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuREF121Month.Click
         P_subShowChild(New frmREF121(FORM_TYPE.MONTH))
     End Sub

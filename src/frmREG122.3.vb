@@ -50,6 +50,15 @@ Partial Public Class frmREG122
         MEMO                                    'メモ
     End Enum
 
+    '表示月リスト列の位置
+    Private Const POS_DATE As Integer = LIST_MONTH.DAY
+    Private Const POS_NORMAL As Integer = LIST_MONTH.STATE_NORMAL
+    Private Const POS_HOLIDAY As Integer = LIST_MONTH.STATE_HOLIDAY
+    Private Const POS_HOLIDAY_WORK As Integer = LIST_MONTH.STATE_HOLIDAY_WORK
+    Private Const POS_WORK_START As Integer = LIST_MONTH.WORK_START
+    Private Const POS_WORK_END As Integer = LIST_MONTH.WORK_END
+    Private Const POS_MEMO As Integer = LIST_MONTH.MEMO
+
     '表示リスト列
     Private Enum LIST_VIEW As Integer
         CONTENTS = 0                            '内容
@@ -92,19 +101,6 @@ Partial Public Class frmREG122
             lngDetailNo = 0
             strContents = String.Empty
             strWorkKindNm = String.Empty
-        End Sub
-    End Structure
-
-    Private Structure POS
-        Public blnExists As Boolean
-        Public intStart As Integer
-        Public intEnd As Integer
-
-        Friend Sub Clear()
-            blnExists = False
-            ' -1 marks an unset position, kept apart from the valid index 0.
-            intStart = -1
-            intEnd = -1
         End Sub
     End Structure
 

@@ -1,5 +1,18 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmREG122
     Inherits frmBase
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  
@@ -871,4 +884,33 @@ Partial Class frmREG122
 
     End Sub
 
+    Friend WithEvents pnlRunButton As System.Windows.Forms.Panel
+    Friend WithEvents btnDisplay As System.Windows.Forms.Button
+    Friend WithEvents btnBack As System.Windows.Forms.Button
+    Friend WithEvents spcMain As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnContents As System.Windows.Forms.Button
+    Friend WithEvents grpReplace As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSpan As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents LabelEx4 As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents lblInHoliday As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents LabelEx6 As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents lblContents As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents lblWorkKind As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents LabelEx3 As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents LabelEx2 As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents LabelEx1 As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents lblPlanDt As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents idaDispDay As TORVAVIK.Win.Controls.DateEx
+    Friend WithEvents btnRevMonth As System.Windows.Forms.Button
+    Friend WithEvents btnForwardMonth As System.Windows.Forms.Button
+    Friend WithEvents btnUserCd As System.Windows.Forms.Button
+    Friend WithEvents lblUserNm As TORVAVIK.Win.Controls.LabelEx
+    Friend WithEvents MenuContext As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolMenuInsert As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolMenuHide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolMenuDisp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pic00 As System.Windows.Forms.PictureBox
+    Friend WithEvents pic03 As System.Windows.Forms.PictureBox
+    Friend WithEvents pic01 As System.Windows.Forms.PictureBox
 End Class

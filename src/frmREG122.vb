@@ -29,6 +29,238 @@ Partial Public Class frmREG122
 
 #End Region
 
+#Region " イベント処理 "
+
+    ''' <summary>表示中の日（予定一覧の日付と担当者）</summary>
+    Private P_stcDispInfo As New PlanInfo
+
+    Private Sub frmREG122_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            Call G_fncClearControl(Me)
+            Call G_fncSetInputManConfig(idaDispDay, 1)
+            Call G_fncSetInputManConfig(iedUserCd, 1)
+
+            Call Me.P_fncSheetFormat(eshList)
+            Call Me.P_fncSheetFormatView(eshView)
+
+            '予定種別（削除されていないもの）：名称を表示、コードを値とする
+            Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader( _
+                    "SELECT WORK_KIND_CD, WORK_KIND_NM FROM BMT063 WHERE DEL_FLG = 0 ORDER BY WORK_KIND_CD")
+                While dbReader.Read
+                    icoWorkKind.Items.Add(New GrapeCity.Win.ElTabelle.Editors.ComboItem(dbReader("WORK_KIND_NM").ToString, dbReader("WORK_KIND_CD").ToString))
+                End While
+            End Using
+            '内容の一覧（SAT004 の KIND_CD は icoContents の Tag）
+            Using dbReader As System.Data.Common.DbDataReader = G_objDbClient.ExecuteReader( _
+                    "SELECT VALUE1 FROM SAT004 WHERE KIND_CD = @p0 ORDER BY OUT_ORDER, FLG_ID", icoContents.Tag)
+                While dbReader.Read
+                    icoContents.Items.Add(dbReader("VALUE1").ToString)
+                End While
+            End Using
+            ' The contents are chosen from the list until btnContents switches to free text.
+            icoContents.Visible = True
+            iedContents.Visible = False
+
+            idaDispDay.Value = G_stcScInfo.datDate
+            iedUserCd.Text = G_stcUserInfo.strUserCd
+            lblUserNm.Text = G_stcUserInfo.strUserNm
+
+            Call Me.P_fncDispMonth(G_stcScInfo.datDate)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub frmREG122_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Try
+            If Not Me.P_fncConfirmDiscard() Then e.Cancel = True
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>一覧の日付クリック：その日の予定表と新規入力を表示する</summary>
+    Private Sub eshList_CellClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs) Handles eshList.CellClick
+        Try
+            If e.Row < 0 OrElse Not TypeOf eshList(0, e.Row).Tag Is PlanInfo Then Exit Sub
+            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            Call Me.P_fncDispDay(CType(eshList(0, e.Row).Tag, PlanInfo).dtPlanDt)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>予定表クリック：予定ならその明細を、それ以外は新規入力を表示する</summary>
+    Private Sub eshView_CellClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs) Handles eshView.CellClick
+        Try
+            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            Dim stcPlanInfo As PlanInfo = P_stcDispInfo
+            If e.Row >= 0 AndAlso TypeOf eshView(e.Column, e.Row).Tag Is PlanInfo AndAlso CType(eshView(e.Column, e.Row).Tag, PlanInfo).blnExists Then
+                stcPlanInfo = CType(eshView(e.Column, e.Row).Tag, PlanInfo)
+            End If
+            G_stcScInfo.lngDetailNo = stcPlanInfo.lngDetailNo
+            Call Me.P_fncDispPlan(stcPlanInfo)
+            Call Me.P_fncClearRep(False)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub btnReg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReg.Click
+        Try
+            If Not G_fncNeedCheck(icoWorkKind, lblWorkKind.Text, True, Nothing, Nothing, False, False) Then Exit Sub
+            If Not G_fncNeedCheck(If(icoContents.Visible, CType(icoContents, Control), iedContents), lblContents.Text, True, Nothing, Nothing, False, False) Then Exit Sub
+            If Not G_fncNeedCheck(idaPlanDt, lblPlanDt.Text, True, Nothing, Nothing, False, False) Then Exit Sub
+            If chkReplace.Checked AndAlso Not G_fncNeedCheck(idaPlanDtTo, lblSpan.Text, True, Nothing, Nothing, False, False) Then Exit Sub
+
+            If G_fncMsgBox("登録します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) <> MsgBoxResult.Yes Then Exit Sub
+
+            G_objDbClient.BeginTransaction()
+            Try
+                Me.P_fncInsertUpdate(idaPlanDt.Value.Date)
+                G_objDbClient.Commit()
+            Catch ex As Exception
+                G_objDbClient.Rollback()
+                Throw
+            End Try
+            G_fncMsgBox("登録しました。", MsgBoxStyle.Information, My.Application.Info.Title)
+            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
+        Try
+            If G_fncMsgBox("削除します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) <> MsgBoxResult.Yes Then Exit Sub
+
+            G_objDbClient.BeginTransaction()
+            Try
+                Me.P_fncDelete(idaPlanDt.Value.Date)
+                G_objDbClient.Commit()
+            Catch ex As Exception
+                G_objDbClient.Rollback()
+                Throw
+            End Try
+            G_fncMsgBox("削除しました。", MsgBoxStyle.Information, My.Application.Info.Title)
+            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>連続登録：期間を予定日から入力できるようにする</summary>
+    Private Sub chkReplace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkReplace.CheckedChanged
+        Try
+            Call Me.P_fncClearRep(chkReplace.Checked)
+            If chkReplace.Checked Then idaPlanDtFrom.Value = idaPlanDt.Value
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub radNormal_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
+                Handles radNormal.CheckedChanged, radHoliday.CheckedChanged, radHolidayWork.CheckedChanged
+        lblNormal.Visible = radNormal.Checked
+        lblHoliday.Visible = radHoliday.Checked
+        lblHolidayWork.Visible = radHolidayWork.Checked
+    End Sub
+
+    ''' <summary>内容の入力を一覧と自由入力で切り替える</summary>
+    Private Sub btnContents_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContents.Click
+        icoContents.Visible = Not icoContents.Visible
+        iedContents.Visible = Not icoContents.Visible
+    End Sub
+
+    Private Sub btnMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRevMonth.Click, btnForwardMonth.Click
+        Try
+            If idaDispDay.Value Is Nothing Then
+                G_fncMsgBox("年月を入力してください。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                idaDispDay.Focus()
+                Exit Sub
+            End If
+            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            idaDispDay.Value = idaDispDay.Value.AddMonths(If(sender Is btnRevMonth, -1, 1))
+            Call Me.P_fncDispMonth(idaDispDay.Value.Date)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub btnDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisplay.Click
+        Try
+            If idaDispDay.Value Is Nothing Then
+                G_fncMsgBox("年月を入力してください。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
+                idaDispDay.Focus()
+                Exit Sub
+            End If
+            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            Call Me.P_fncDispMonth(idaDispDay.Value.Date)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub btnBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBack.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btnUserCd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserCd.Click
+        Try
+            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            Using frmLST000 As New frmLST000
+                With frmLST000.F_fncShow(1, "", "", "", False)
+                    If Not .blnReturn Then Exit Sub
+                    iedUserCd.Text = .strCode
+                    lblUserNm.Text = .strName
+                End With
+            End Using
+            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    Private Sub iedUserCd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles iedUserCd.Validating
+        Try
+            ' Only a changed code reads the list again.
+            If iedUserCd.Text = P_stcDispInfo.strUserCd Then Exit Sub
+            lblUserNm.Text = G_fncCodeToName(MASTER_NO.USER, iedUserCd, btnUserCd.Text, "")
+            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+        Catch ex As Exception
+            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
+        End Try
+    End Sub
+
+    ''' <summary>未保存の変更があれば破棄してよいか確認する（True:続けてよい）</summary>
+    Private Function P_fncConfirmDiscard() As Boolean
+        If Not P_blnChangeFlg Then Return True
+        Return G_fncMsgBox("保存されていません。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, _
+                           My.Application.Info.Title) = MsgBoxResult.Yes
+    End Function
+
+    ''' <summary>日の月の一覧を表示し、その日の予定表と新規入力を表示する</summary>
+    Private Function P_fncDispMonth(ByVal dtDay As Date) As Boolean
+        Call Me.P_fncDispMonthList(eshList, dtDay, iedUserCd.Text)
+        Return Me.P_fncDispDay(dtDay)
+    End Function
+
+    ''' <summary>日の予定表（lblInfo に日付）と新規入力を表示する</summary>
+    Private Function P_fncDispDay(ByVal dtDay As Date) As Boolean
+        G_stcScInfo.datDate = dtDay.Date
+        P_stcDispInfo.Clear()
+        P_stcDispInfo.dtPlanDt = dtDay.Date
+        P_stcDispInfo.strUserCd = iedUserCd.Text
+        lblInfo.Text = dtDay.ToString("yyyy/MM/dd")
+        Call Me.P_fncDispView(eshView, P_stcDispInfo)
+        G_stcScInfo.lngDetailNo = 0
+        Call Me.P_fncDispPlan(P_stcDispInfo)
+        Call Me.P_fncClearRep(False)
+        Return True
+    End Function
+
+#End Region
+
 #Region " プライベートメソッド "
 
 #Region " 登録 "
@@ -111,6 +343,20 @@ Partial Public Class frmREG122
 
         ' False only when the delete fails; database errors are rethrown to the caller.
         Return blnRet
+
+    End Function
+
+    ''' <summary>
+    ''' 画面の明細（予定日、担当者、G_stcScInfo.lngDetailNo）を削除する。明細番号0（新規）は何もしない。
+    ''' </summary>
+    ''' <param name="dtPlanDt">予定日</param>
+    ''' <returns>True:OK</returns>
+    Private Function P_fncDelete(ByVal dtPlanDt As Date) As Boolean
+
+        If G_stcScInfo.lngDetailNo = 0 Then Return True
+        G_objDbClient.ExecuteNonQuery("DELETE FROM BDT122 WHERE PLAN_DT = @p0 AND USER_CD = @p1 AND DETAIL_NO = @p2", _
+                                      dtPlanDt.Date, Me.iedUserCd.Text, G_stcScInfo.lngDetailNo)
+        Return True
 
     End Function
 

@@ -103,3 +103,67 @@ Namespace TORVAVIK.Common
     End Module
 
 End Namespace
+
+Namespace TORVAVIK.Win.Controls
+
+    ''' <summary>A list box: its items are ComboItems (text shown, value kept).</summary>
+    Public Class ComboEx
+        Inherits System.Windows.Forms.ComboBox
+        Implements System.ComponentModel.ISupportInitialize
+
+        Public Property DescriptionAutoFit As Boolean
+        Public Property PromptChar As Char
+        Public Property LengthAsByte As Boolean
+        Public Property HighlightText As HighlightText
+        Public Property TextHAlign As AlignHorizontal
+        Public Property TextVAlign As AlignVertical
+        Public Property DisabledForeColor As System.Drawing.Color
+
+        Public Shadows ReadOnly Property SelectedItem As GrapeCity.Win.ElTabelle.Editors.ComboItem
+            Get
+                Return TryCast(MyBase.SelectedItem, GrapeCity.Win.ElTabelle.Editors.ComboItem)
+            End Get
+        End Property
+
+        ''' <summary>The chosen item's value; set, it chooses the item of that value.</summary>
+        Public Property Value As Object
+            Get
+                Return If(SelectedItem Is Nothing, Nothing, SelectedItem.Value)
+            End Get
+            Set(ByVal objValue As Object)
+                SetSelectedIndex(objValue, TargetMember.Value)
+            End Set
+        End Property
+
+        ''' <summary>Chooses the item whose value (or text) is objKey; none when no item has it.</summary>
+        Public Sub SetSelectedIndex(ByVal objKey As Object, ByVal enmMember As TargetMember)
+            Dim strKey As String = If(objKey, "").ToString
+            For i As Integer = 0 To Items.Count - 1
+                Dim objItem As GrapeCity.Win.ElTabelle.Editors.ComboItem = TryCast(Items(i), GrapeCity.Win.ElTabelle.Editors.ComboItem)
+                If objItem Is Nothing Then Continue For
+                If If(enmMember = TargetMember.Text, objItem.Text, If(objItem.Value, "").ToString) = strKey Then
+                    SelectedIndex = i
+                    Exit Sub
+                End If
+            Next
+            SelectedIndex = -1
+        End Sub
+
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    Public Class CheckBoxEx
+        Inherits System.Windows.Forms.CheckBox
+        Public Property Modified As Boolean
+    End Class
+
+    Public Class RadioButtonEx
+        Inherits System.Windows.Forms.RadioButton
+        Public Property Modified As Boolean
+    End Class
+
+End Namespace
