@@ -172,7 +172,8 @@ Partial Public Class frmREG122
         iedContents.Visible = Not icoContents.Visible
     End Sub
 
-    Private Sub btnMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRevMonth.Click, btnForwardMonth.Click
+    ''' <summary>＜＜ ＞＞ は前月・次月、再表示は同じ月を表示し直す</summary>
+    Private Sub btnMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRevMonth.Click, btnForwardMonth.Click, btnDisplay.Click
         Try
             If idaDispDay.Value Is Nothing Then
                 G_fncMsgBox("年月を入力してください。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
@@ -180,21 +181,8 @@ Partial Public Class frmREG122
                 Exit Sub
             End If
             If Not Me.P_fncConfirmDiscard() Then Exit Sub
-            idaDispDay.Value = idaDispDay.Value.AddMonths(If(sender Is btnRevMonth, -1, 1))
-            Call Me.P_fncDispMonth(idaDispDay.Value.Date)
-        Catch ex As Exception
-            G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
-        End Try
-    End Sub
-
-    Private Sub btnDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisplay.Click
-        Try
-            If idaDispDay.Value Is Nothing Then
-                G_fncMsgBox("年月を入力してください。", MsgBoxStyle.Exclamation, My.Application.Info.Title)
-                idaDispDay.Focus()
-                Exit Sub
-            End If
-            If Not Me.P_fncConfirmDiscard() Then Exit Sub
+            If sender Is btnRevMonth Then idaDispDay.Value = idaDispDay.Value.AddMonths(-1)
+            If sender Is btnForwardMonth Then idaDispDay.Value = idaDispDay.Value.AddMonths(1)
             Call Me.P_fncDispMonth(idaDispDay.Value.Date)
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
