@@ -841,8 +841,9 @@ Namespace GrapeCity.Win.ElTabelle
                     Dim objRect As New Rectangle(P_intColX(c), 0, intWidth, intHeight)
                     Dim objHeader As HeaderCell = If(ColumnHeaders.HeaderCells.ContainsKey(c), ColumnHeaders.HeaderCells(c), New HeaderCell)
                     If objMerge IsNot Nothing AndAlso ColumnHeaders.HeaderCells.ContainsKey(objMerge.Column1) Then objHeader = ColumnHeaders.HeaderCells(objMerge.Column1)
-                    P_subPaintHeaderCell(g, objRect, If(objHeader.Value, "").ToString, P_fncFirstColor(objHeader.BackColor, SystemColors.Control),
-                                         P_fncFirstColor(objHeader.ForeColor, SystemColors.ControlText), objHeaderFont)
+                    ' A header with no colour of its own takes its column's.
+                    P_subPaintHeaderCell(g, objRect, If(objHeader.Value, "").ToString, P_fncFirstColor(objHeader.BackColor, Columns(c).BackColor, SystemColors.Control),
+                                         P_fncFirstColor(objHeader.ForeColor, Columns(c).ForeColor, SystemColors.ControlText), objHeaderFont)
                 Next
             End If
             If RowHeaders.Visible Then
