@@ -113,18 +113,7 @@ Partial Public Class frmREG122
             If Not G_fncNeedCheck(idaPlanDt, lblPlanDt.Text, True, Nothing, Nothing, False, False) Then Exit Sub
             If chkReplace.Checked AndAlso Not G_fncNeedCheck(idaPlanDtTo, lblSpan.Text, True, Nothing, Nothing, False, False) Then Exit Sub
 
-            If G_fncMsgBox("登録します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) <> MsgBoxResult.Yes Then Exit Sub
-
-            G_objDbClient.BeginTransaction()
-            Try
-                Me.P_fncInsertUpdate(idaPlanDt.Value.Date)
-                G_objDbClient.Commit()
-            Catch ex As Exception
-                G_objDbClient.Rollback()
-                Throw
-            End Try
-            G_fncMsgBox("登録しました。", MsgBoxStyle.Information, My.Application.Info.Title)
-            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+            Call Me.P_fncSaveInTransaction("登録します。よろしいですか？", "登録しました。", AddressOf P_fncInsertUpdate)
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         End Try
@@ -132,22 +121,29 @@ Partial Public Class frmREG122
 
     Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
         Try
-            If G_fncMsgBox("削除します。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) <> MsgBoxResult.Yes Then Exit Sub
-
-            G_objDbClient.BeginTransaction()
-            Try
-                Me.P_fncDelete(idaPlanDt.Value.Date)
-                G_objDbClient.Commit()
-            Catch ex As Exception
-                G_objDbClient.Rollback()
-                Throw
-            End Try
-            G_fncMsgBox("削除しました。", MsgBoxStyle.Information, My.Application.Info.Title)
-            Call Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+            Call Me.P_fncSaveInTransaction("削除します。よろしいですか？", "削除しました。", AddressOf P_fncDelete)
         Catch ex As Exception
             G_fncMsgBox(Me.Text & "でエラーが発生しました。" & vbCrLf & "内容：" & ex.Message, MsgBoxStyle.Critical, My.Application.Info.Title)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' 確認の上、予定日の登録または削除を1つのトランザクションで行い、完了を知らせて表示し直す。
+    ''' </summary>
+    Private Function P_fncSaveInTransaction(ByVal strAsk As String, ByVal strDone As String, ByVal fncSave As Func(Of Date, Boolean)) As Boolean
+        If G_fncMsgBox(strAsk, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, My.Application.Info.Title) <> MsgBoxResult.Yes Then Return False
+
+        G_objDbClient.BeginTransaction()
+        Try
+            fncSave(idaPlanDt.Value.Date)
+            G_objDbClient.Commit()
+        Catch ex As Exception
+            G_objDbClient.Rollback()
+            Throw
+        End Try
+        G_fncMsgBox(strDone, MsgBoxStyle.Information, My.Application.Info.Title)
+        Return Me.P_fncDispMonth(P_stcDispInfo.dtPlanDt)
+    End Function
 
     ''' <summary>連続登録：期間を予定日から入力できるようにする</summary>
     Private Sub chkReplace_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkReplace.CheckedChanged

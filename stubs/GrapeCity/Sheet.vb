@@ -186,9 +186,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Return P_fncRangeCells(CellRange).Select(Function(c) c.BackColor).FirstOrDefault()
             End Get
             Set(ByVal objColor As Color)
-                For Each objCell As Cell In P_fncRangeCells(CellRange)
-                    objCell.BackColor = objColor
-                Next
+                P_subEachCell(Sub(c) c.BackColor = objColor)
                 If CellRange.Style = RangeStyle.Both Then
                     For intCol As Integer = Math.Max(CellRange.Column1, 0) To If(CellRange.Column2 < 0, MaxColumns - 1, CellRange.Column2)
                         ColumnHeaders(intCol).BackColor = objColor
@@ -202,9 +200,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Return P_fncRangeCells(CellRange).Select(Function(c) c.ForeColor).FirstOrDefault()
             End Get
             Set(ByVal objColor As Color)
-                For Each objCell As Cell In P_fncRangeCells(CellRange)
-                    objCell.ForeColor = objColor
-                Next
+                P_subEachCell(Sub(c) c.ForeColor = objColor)
             End Set
         End Property
 
@@ -213,9 +209,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Return P_fncRangeCells(CellRange).Select(Function(c) c.AlignHorizontal).FirstOrDefault()
             End Get
             Set(ByVal enmAlign As AlignHorizontal)
-                For Each objCell As Cell In P_fncRangeCells(CellRange)
-                    objCell.AlignHorizontal = enmAlign
-                Next
+                P_subEachCell(Sub(c) c.AlignHorizontal = enmAlign)
             End Set
         End Property
 
@@ -224,11 +218,16 @@ Namespace GrapeCity.Win.ElTabelle
                 Return P_fncRangeCells(CellRange).Select(Function(c) c.AlignVertical).FirstOrDefault()
             End Get
             Set(ByVal enmAlign As AlignVertical)
-                For Each objCell As Cell In P_fncRangeCells(CellRange)
-                    objCell.AlignVertical = enmAlign
-                Next
+                P_subEachCell(Sub(c) c.AlignVertical = enmAlign)
             End Set
         End Property
+
+        ''' <summary>Sets something on every cell of CellRange.</summary>
+        Private Sub P_subEachCell(ByVal subSet As Action(Of Cell))
+            For Each objCell As Cell In P_fncRangeCells(CellRange)
+                subSet(objCell)
+            Next
+        End Sub
 
         Friend ReadOnly Property DefaultRowHeight As Integer
             Get

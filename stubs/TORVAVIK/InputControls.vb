@@ -78,14 +78,11 @@ Namespace TORVAVIK.Win.Controls
 
         Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
             Dim dtValue As Date
-            If Me.Text.Trim = String.Empty Then
-                P_objValue = Nothing
-            ElseIf Date.TryParseExact(Me.Text.Trim, Format.Pattern, CultureInfo.InvariantCulture, DateTimeStyles.None, dtValue) Then
-                P_objValue = New DateTimeEx(dtValue)
+            If Date.TryParseExact(Me.Text.Trim, Format.Pattern, CultureInfo.InvariantCulture, DateTimeStyles.None, dtValue) Then
+                Me.Value = New DateTimeEx(dtValue)
             Else
-                P_objValue = Me.Text
+                Me.Value = Me.Text.Trim
             End If
-            Me.Value = P_objValue
             MyBase.OnValidating(e)
         End Sub
     End Class
