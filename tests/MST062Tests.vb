@@ -65,7 +65,9 @@ Public Class MST062Tests
         P_frm.btnReg.PerformClick()
         Assert.Equal({"表示背景色を入力してください。"}, Ui.Messages)
 
-        Ui.TypeCell(P_frm.eshList, 4, 2, "255")
+        Ui.NextColor = Color.FromArgb(255, 0, 0)
+        Ui.DoubleClickCell(P_frm.eshList, 4, 2)
+        Assert.Equal("255", P_frm.eshList(4, 2).Text)
         Ui.TypeCell(P_frm.eshList, 5, 2, "0")
         Ui.TypeCell(P_frm.eshList, 0, 2, "A")
         Ui.Messages.Clear()
@@ -82,15 +84,37 @@ Public Class MST062Tests
     End Sub
 
     <Fact>
-    Public Sub Colours_DialogWritesTheWin32NumberAndTheTypedColourColoursThePreview()
+    Public Sub Colours_DialogWritesTheWin32NumberColoursThePreviewAndIsAnUnsavedEdit()
         Ui.NextColor = Color.FromArgb(0, 255, 0)
         Ui.DoubleClickCell(P_frm.eshList, 4, 0)
         Assert.Equal("65280", P_frm.eshList(4, 0).Text)
+        Assert.Equal(Color.Lime.ToArgb, P_frm.eshList(3, 0).BackColor.ToArgb)
+        Ui.Replies.Enqueue(DialogResult.No)
+        P_frm.Close()
+        Assert.Equal({"保存されていません。よろしいですか？"}, Ui.Messages)
 
         Ui.TypeCell(P_frm.eshList, 4, 1, "65535")
         Assert.Equal(Color.Yellow.ToArgb, P_frm.eshList(3, 1).BackColor.ToArgb)
         Ui.TypeCell(P_frm.eshList, 5, 1, "")
         Assert.Equal("", P_frm.eshList(3, 1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub Typing_ARowCellAfterCellWithEnterAndLettersThatAreMenuMnemonics()
+        Using frmMain As New frmREG120
+            Ui.Show(frmMain)
+            frmMain.mnuMST062.PerformClick()
+            Dim frmMaster As frmMST062 = CType(frmMain.MdiChildren.Single, frmMST062)
+            frmMaster.eshList.Focus()
+            frmMaster.eshList.ActivePosition = New Position(0, 2)
+            Ui.Type(frmMain, "X" & vbCr & "08:00" & vbCr & "17:00" & vbCr & vbCr & "255" & vbCr & "0" & vbCr & "m1" & vbCr)
+            Ui.Replies.Enqueue(DialogResult.Yes)
+            frmMaster.btnReg.PerformClick()
+
+            Assert.Equal({"登録します。よろしいですか？", "登録しました。"}, Ui.Messages)
+            Assert.Single(frmMain.MdiChildren)
+            Assert.Equal("m1", TestDb.Scalar("SELECT MEMO FROM BMT062 WHERE WORK_SHIFT = 'X' AND START_TIME = '08:00' AND END_TIME = '17:00' AND DISP_COLOR = 255 AND DISP_FCOLOR = 0"))
+        End Using
     End Sub
 
     <Fact>

@@ -75,6 +75,7 @@ Public Class MST063Tests
         Ui.NextColor = Color.FromArgb(0, 0, 255)
         Ui.DoubleClickCell(P_frm.eshList, 3, 0)
         Assert.Equal("16711680", P_frm.eshList(3, 0).Text)
+        Assert.Equal(Color.Blue.ToArgb, P_frm.eshList(2, 0).BackColor.ToArgb)
         Ui.DoubleClickCell(P_frm.eshList, -1, 1)
         Assert.Equal("休暇", P_frm.eshList(1, 2).Text)
         P_frm.eshList.ActivePosition = New Position(0, 50)

@@ -53,6 +53,7 @@ Public Class REF121Tests
         Assert.Equal("10日  09:00-18:00" & vbCrLf & Space(6) & "19:00-22:00", objDay(0, 0).Text)
         Assert.Equal("08:30-09:00" & vbCrLf & "朝礼", objDay(0, 1).Text)
         Assert.Equal("10:00-11:00" & vbCrLf & "定例会議", objDay(0, 2).Text)
+        Assert.InRange(objDay.Rows(2).Height, 2 * objDay.Font.Height, 3 * objDay.Font.Height)
         Assert.Equal("", DaySheet(P_dtMonth.AddDays(11))(0, 1).Text)
         Assert.True(DaySheet(P_dtMonth).Enabled)
         Dim intFirst As Integer = P_dtMonth.DayOfWeek

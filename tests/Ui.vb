@@ -79,6 +79,29 @@ Friend Module Ui
         P_subInvoke(objControl, "OnKeyDown", New KeyEventArgs(enmKey))
     End Sub
 
+    ''' <summary>Types keys as the keyboard does: each goes to the control that has the focus, through the form's
+    ''' own key processing (shortcuts, mnemonics), then to the control. vbCr is Enter.</summary>
+    Friend Sub Type(ByVal objForm As Form, ByVal strKeys As String)
+        For Each chrKey As Char In strKeys
+            P_subSend(objForm, &H100, If(chrKey = vbCr, Keys.Enter, If(Char.IsLetterOrDigit(chrKey), CType(AscW(Char.ToUpper(chrKey)), Keys), Keys.None)))
+            If chrKey <> vbCr Then P_subSend(objForm, &H102, CType(AscW(chrKey), Keys))
+        Next
+    End Sub
+
+    Private Sub P_subSend(ByVal objForm As Form, ByVal intMessage As Integer, ByVal enmParam As Keys)
+        Dim objFocus As Control = objForm
+        Do
+            Dim objChild As Control = objFocus.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.ContainsFocus)
+            If objChild Is Nothing Then Exit Do
+            objFocus = objChild
+        Loop
+        Dim objMessage As Message = Message.Create(objFocus.Handle, intMessage, CType(enmParam, IntPtr), IntPtr.Zero)
+        If objFocus.PreProcessControlMessage(objMessage) <> PreProcessControlState.MessageProcessed Then
+            objFocus.GetType.GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objFocus, New Object() {objMessage})
+        End If
+        Pump()
+    End Sub
+
     ''' <summary>Goes to a cell, opens its editor with F2, enters the text (or picks the item) and presses Enter.</summary>
     Friend Sub TypeCell(ByVal objSheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer, ByVal strText As String)
         objSheet.Focus()
@@ -104,8 +127,16 @@ Friend Module Ui
         P_subInvoke(objSheet, "OnMouseDown", P_fncMouse(objSheet, intCol, intRow, 1))
     End Sub
 
-    ''' <summary>Double-clicks a cell, or the row header when intCol is -1.</summary>
+    ''' <summary>Double-clicks a cell, or the row header when intCol is -1: the second click goes to whatever the
+    ''' first one put under the mouse, such as the editor of a cell that was active.</summary>
     Friend Sub DoubleClickCell(ByVal objSheet As Sheet, ByVal intCol As Integer, ByVal intRow As Integer)
+        Dim objFirst As MouseEventArgs = P_fncMouse(objSheet, intCol, intRow, 1)
+        P_subInvoke(objSheet, "OnMouseDown", objFirst)
+        Dim objOnTop As Control = objSheet.GetChildAtPoint(objFirst.Location, GetChildAtPointSkip.Invisible)
+        If objOnTop IsNot Nothing Then
+            P_subInvoke(objOnTop, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 3, 3, 0))
+            Exit Sub
+        End If
         P_subInvoke(objSheet, "OnMouseDown", P_fncMouse(objSheet, intCol, intRow, 2))
         P_subInvoke(objSheet, "OnMouseDoubleClick", P_fncMouse(objSheet, intCol, intRow, 2))
     End Sub

@@ -25,6 +25,8 @@ Namespace GrapeCity.Win.ElTabelle
         Private P_objEditPos As Position
         Private P_txtEdit As TextBox
         Private P_cboEdit As ComboBox
+        ''' <summary>When a click on the active cell opened its editor: a click on the editor soon after is a double-click.</summary>
+        Private P_datEditClick As Date
         ' Layout of the last paint: left/top and width/height; Integer.MinValue for scrolled-out parts.
         Private P_intColX(), P_intColW(), P_intRowY(), P_intRowH() As Integer
 
@@ -350,6 +352,12 @@ Namespace GrapeCity.Win.ElTabelle
             If P_blnRedraw Then Invalidate()
         End Sub
 
+        ''' <summary>Paints again and tells ValueChanged when a cell's text has changed, by its editor or from code.</summary>
+        Friend Sub CellChanged(ByVal objCell As Cell, ByVal strBefore As String)
+            RefreshView()
+            If objCell.Text <> strBefore Then RaiseEvent ValueChanged(Me, New ValueChangedEventArgs(objCell.Position))
+        End Sub
+
         Private Function P_fncNewRow() As Row
             Dim objRow As New Row(Me)
             For i As Integer = 0 To MaxColumns - 1
@@ -378,12 +386,14 @@ Namespace GrapeCity.Win.ElTabelle
             Next
         End Function
 
+        ''' <summary>The height that shows the row's texts at the widths their columns are drawn at.</summary>
         Friend Function ContentHeight(ByVal objRow As Row) As Integer
             Dim intHeight As Integer = 0
+            P_subLayout()
             For i As Integer = 0 To MaxColumns - 1
                 Dim strText As String = objRow.Cells(i).Text
                 If strText = "" OrElse Columns(i).Hidden Then Continue For
-                Dim objSize As Size = TextRenderer.MeasureText(strText, If(objRow.Cells(i).Font, Font), New Size(Math.Max(Columns(i).Width, 1), 0), TextFormatFlags.WordBreak)
+                Dim objSize As Size = TextRenderer.MeasureText(strText, If(objRow.Cells(i).Font, Font), New Size(Math.Max(P_intColW(i) - 4, 1), 0), TextFormatFlags.WordBreak)
                 intHeight = Math.Max(intHeight, objSize.Height + 6)
             Next
             Return intHeight
@@ -542,6 +552,7 @@ Namespace GrapeCity.Win.ElTabelle
                 If P_cboEdit Is Nothing Then
                     P_cboEdit = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
                     AddHandler P_cboEdit.KeyDown, AddressOf P_subEditKeyDown
+                    AddHandler P_cboEdit.MouseDown, AddressOf P_subEditMouseDown
                     AddHandler P_cboEdit.Leave, Sub() P_fncEndEdit(True)
                     Controls.Add(P_cboEdit)
                 End If
@@ -560,6 +571,7 @@ Namespace GrapeCity.Win.ElTabelle
                 If P_txtEdit Is Nothing Then
                     P_txtEdit = New TextBox With {.BorderStyle = BorderStyle.None}
                     AddHandler P_txtEdit.KeyDown, AddressOf P_subEditKeyDown
+                    AddHandler P_txtEdit.MouseDown, AddressOf P_subEditMouseDown
                     AddHandler P_txtEdit.Leave, Sub() P_fncEndEdit(True)
                     Controls.Add(P_txtEdit)
                 End If
@@ -589,7 +601,7 @@ Namespace GrapeCity.Win.ElTabelle
                 objInput = P_txtEdit.Text
                 P_txtEdit.Visible = False
             End If
-            If Not ContainsFocus Then Focus()
+            If ContainsFocus Then Focus()
             If Not blnCommit OrElse objPos.Row >= MaxRows OrElse objPos.Column >= MaxColumns Then Return True
             Dim objCell As Cell = Me(objPos.Column, objPos.Row)
             Dim strBefore As String = objCell.Text
@@ -606,7 +618,6 @@ Namespace GrapeCity.Win.ElTabelle
             If objCell.Text = strBefore Then Return True
             RaiseEvent CellNotify(Me, New CellNotifyEventArgs(CellNotifyEvents.DataChanged, objPos))
             If blnCombo Then RaiseEvent CellNotify(Me, New CellNotifyEventArgs(CellNotifyEvents.CellLeaveCommit, objPos))
-            RaiseEvent ValueChanged(Me, New ValueChangedEventArgs(objPos))
             Return True
         End Function
 
@@ -621,6 +632,13 @@ Namespace GrapeCity.Win.ElTabelle
                     e.SuppressKeyPress = True
                     If P_fncEndEdit(True) Then P_subMove(e.KeyCode)
             End Select
+        End Sub
+
+        Private Sub P_subEditMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+            If (Date.Now - P_datEditClick).TotalMilliseconds > SystemInformation.DoubleClickTime Then Exit Sub
+            Dim objPos As Position = P_objEditPos
+            P_fncEndEdit(False)
+            RaiseEvent CellDoubleClick(Me, New ClickEventArgs(objPos.Column, objPos.Row))
         End Sub
 
         ''' <summary>Moves the active cell for a key; Enter follows the sheet's shortcut.</summary>
@@ -655,6 +673,11 @@ Namespace GrapeCity.Win.ElTabelle
                     Return True
             End Select
             Return MyBase.IsInputKey(keyData)
+        End Function
+
+        ''' <summary>Every printable character goes to the grid to start an edit, not to a menu's mnemonic.</summary>
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return Not Char.IsControl(charCode) OrElse MyBase.IsInputChar(charCode)
         End Function
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
@@ -699,6 +722,7 @@ Namespace GrapeCity.Win.ElTabelle
             If objPos Is Nothing OrElse objPos.Column < 0 OrElse objPos.Row < 0 Then Exit Sub
             If Not P_fncEndEdit(True) Then Exit Sub
             If objPos.Column = P_objActive.Column AndAlso objPos.Row = P_objActive.Row AndAlso e.Clicks = 1 Then
+                P_datEditClick = Date.Now
                 P_subBeginEdit(Nothing)
             Else
                 ActivePosition = objPos

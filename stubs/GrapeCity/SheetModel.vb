@@ -58,9 +58,10 @@ Namespace GrapeCity.Win.ElTabelle
                 Return P_objValue
             End Get
             Set(ByVal objValue As Object)
+                Dim strBefore As String = Text
                 Dim objResult As Object = Nothing
                 If EffectiveEditor.ParseValue(objValue, objResult) Then P_objValue = objResult Else P_objValue = objValue
-                P_objSheet.RefreshView()
+                P_objSheet.CellChanged(Me, strBefore)
             End Set
         End Property
 
@@ -73,8 +74,9 @@ Namespace GrapeCity.Win.ElTabelle
                 Dim objCombo As SuperiorComboEditor = TryCast(EffectiveEditor, SuperiorComboEditor)
                 Dim objItem As ComboItem = If(objCombo Is Nothing, Nothing, objCombo.FindByText(strText))
                 If objItem IsNot Nothing Then
+                    Dim strBefore As String = Text
                     P_objValue = If(String.IsNullOrEmpty(objItem.Text), Nothing, objItem.Value)
-                    P_objSheet.RefreshView()
+                    P_objSheet.CellChanged(Me, strBefore)
                 Else
                     Value = strText
                 End If
