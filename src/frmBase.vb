@@ -20,6 +20,17 @@ Public Class frmBase
         P_blnChangeFlg = True
     End Sub
 
+    ''' <summary>
+    ''' 閉じる時の検証（Mono の Form は閉じる時にここで全ての子コントロールを検証する）。
+    ''' .NET Framework と同じくアクティブなコントロールだけを検証する。
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        If ActiveControl Is Nothing OrElse Not ActiveControl.CausesValidation Then Return True
+        Dim e As New System.ComponentModel.CancelEventArgs
+        GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ActiveControl, New Object() {e})
+        Return Not e.Cancel
+    End Function
+
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         MyBase.OnLoad(e)
         P_subAddChangeHandler(Me)

@@ -386,9 +386,10 @@ Public Class frmREF122
 
             If G_stcScInfo.objTip IsNot Nothing Then G_stcScInfo.objTip.CloseTip()
 
-            ' For a day column c the tip text is kept in hidden column c+7, written when the plan
-            ' rows are filled. No text there means no plan was written on that row.
-            If eshList(e.Column + 7, e.Row).Text = "" Then Exit Sub
+            ' For a day column c (1 to 7) the tip text is kept in hidden column c+7, written when the
+            ' plan rows are filled. No text there means no plan was written on that row; the name
+            ' column 0 has no tip.
+            If e.Column < 1 OrElse eshList(e.Column + 7, e.Row).Text = "" Then Exit Sub
 
             Dim strParam() As String
             ' The stored text is the detail block, a comma, then the member name, so part 0 is the

@@ -14,7 +14,7 @@ Public Class REF122Tests
         TestDb.Exec("INSERT INTO BMT060 (GROUP_CD, GROUP_NM, DEL_FLG) VALUES ('01', '第一班', 0)")
         TestDb.Exec("INSERT INTO BMT061 (GROUP_CD, USER_CD) VALUES ('01', '001'), ('01', '002')")
         TestDb.Exec("INSERT INTO BMT063 (WORK_KIND_CD, DEL_FLG, WORK_KIND_NM, DISP_COLOR, DISP_FCOLOR, FUNC_ID) VALUES ('1', 0, '会議', 65280, 0, 0)")
-        TestDb.Exec("INSERT INTO BDT121 (WORK_DT, USER_CD, WORK_SHIFT1, WORK_START1, WORK_END1) VALUES (@p0, '001', 'A', '09:00', '18:00')", P_dtDay)
+        TestDb.Exec("INSERT INTO BDT121 (WORK_DT, USER_CD, WORK_SHIFT1, WORK_START1, WORK_END1) VALUES (@p0, '001', 'A', '09:00', '18:00'), (@p1, '001', 'B', '13:00', '22:00')", P_dtDay, P_dtDay.AddDays(6))
         For Each objPlan As Object() In {New Object() {1, "13:00", "14:00", "来客"}, New Object() {2, "10:00", "11:00", "定例会議"}}
             TestDb.Exec("INSERT INTO BDT122 (PLAN_DT, USER_CD, DETAIL_NO, WORK_KIND_CD, PLAN_START, PLAN_END, CONTENTS, SUPPLEMENT, HOLIDAY_ID) VALUES (@p0, '001', @p1, '1', @p2, @p3, @p4, '会議室', 0)",
                         P_dtDay.AddDays(1), objPlan(0), P_dtDay.AddDays(1).Add(TimeSpan.Parse(CStr(objPlan(1)))), P_dtDay.AddDays(1).Add(TimeSpan.Parse(CStr(objPlan(2)))), objPlan(3))
@@ -45,6 +45,9 @@ Public Class REF122Tests
 
     <Fact>
     Public Sub ClickingAPlan_ShowsTheTipWithTheUsersNameAndScrollingClosesIt()
+        Ui.ClickCell(P_frm.eshList, 0, 0)
+        Assert.Empty(Ui.Messages)
+        Assert.Null(G_stcScInfo.objTip.TipText)
         Ui.ClickCell(P_frm.eshList, 2, 1)
         Assert.Equal("山田", G_stcScInfo.objTip.ToolTipTitle)
         Assert.Equal("【日時】10:00-11:00" & vbCrLf & "【種別】会議" & vbCrLf & "【内容】定例会議" & vbCrLf & "【補足】会議室", G_stcScInfo.objTip.TipText)

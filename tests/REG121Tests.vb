@@ -120,6 +120,21 @@ Public Class REG121Tests
     End Sub
 
     <Fact>
+    Public Sub Closing_AsksOnlyWithAnEditAndNoKeepsTheFormAndTheEdit()
+        P_subOpen()
+        P_frm.btnMenu.PerformClick()
+        Assert.True(P_frm.IsDisposed)
+
+        P_subOpen()
+        Ui.TypeCell(P_frm.eshList, 2, Block(1), "B")
+        Ui.Replies.Enqueue(DialogResult.No)
+        P_frm.btnMenu.PerformClick()
+        Assert.Equal({"保存されていません。よろしいですか？"}, Ui.Messages)
+        Assert.False(P_frm.IsDisposed)
+        Assert.Equal("B", P_frm.eshList(2, Block(1)).Text)
+    End Sub
+
+    <Fact>
     Public Sub SectionFilter_BehindTheNormalType_ListsOnlyThatSectionsUsers()
         G_stcUserInfo.bytISJcalType = ISJCAL_TYPE.Normal
         P_subOpen()

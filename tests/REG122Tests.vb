@@ -177,11 +177,12 @@ Public Class REG122Tests
         Ui.ClickCell(P_frm.eshList, 0, 14)
         Assert.Equal(P_dtFirst.AddDays(14).ToString("yyyy/MM/dd"), P_frm.lblInfo.Text)
 
-        P_frm.iedSupplement.Text = "メモ"
+        P_frm.icoWorkKind.SelectedIndex = 1
         Ui.Replies.Enqueue(DialogResult.No)
         Ui.ClickCell(P_frm.eshList, 0, 2)
         Assert.Equal({"保存されていません。よろしいですか？"}, Ui.Messages)
         Assert.Equal(P_dtFirst.AddDays(14).ToString("yyyy/MM/dd"), P_frm.lblInfo.Text)
+        Assert.Equal("休暇", P_frm.icoWorkKind.Text)
         Ui.Replies.Enqueue(DialogResult.No)
         P_frm.btnBack.PerformClick()
         Ui.Pump()

@@ -146,6 +146,12 @@ Namespace TORVAVIK.Win.Controls
             SelectedIndex = -1
         End Sub
 
+        ''' <summary>A new chosen item changes the text, as on .NET Framework: Mono raises no TextChanged for a drop-down list.</summary>
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            If DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList Then OnTextChanged(EventArgs.Empty)
+        End Sub
+
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
