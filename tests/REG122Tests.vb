@@ -179,7 +179,7 @@ Public Class REG122Tests
 
         P_frm.icoWorkKind.SelectedIndex = 1
         Ui.Replies.Enqueue(DialogResult.No)
-        Ui.ClickCell(P_frm.eshList, 0, 2)
+        Ui.ClickCell(P_frm.eshList, 0, 13)
         Assert.Equal({"保存されていません。よろしいですか？"}, Ui.Messages)
         Assert.Equal(P_dtFirst.AddDays(14).ToString("yyyy/MM/dd"), P_frm.lblInfo.Text)
         Assert.Equal("休暇", P_frm.icoWorkKind.Text)
