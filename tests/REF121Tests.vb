@@ -93,6 +93,26 @@ Public Class REF121Tests
     End Sub
 
     <Fact>
+    Public Sub ADayScrolledDown_ShowsItsFirstRowAgainAfterTheMonthIsShownAgain()
+        For intNo As Integer = 3 To 5
+            P_subPlan("999", 9, intNo, (9 + 2 * intNo).ToString & ":00", (10 + 2 * intNo).ToString & ":00", "打合せ" & intNo, "1", 0)
+        Next
+        Using frmMain As New frmREG120
+            Ui.Show(frmMain)
+            frmMain.mnuREF121Month.PerformClick()
+            P_frm = CType(frmMain.MdiChildren.Single, frmREF121)
+            DaySheet(P_dtMonth.AddDays(9)).TopLeft = New Position(0, 3)
+            P_frm.btnForwardMonth.PerformClick()
+            P_frm.btnRevMonth.PerformClick()
+            Dim objDay As SheetEx = DaySheet(P_dtMonth.AddDays(9))
+            ' Row 0 is frozen: row 1, the day's first plan, is the top row.
+            Assert.Equal(1, objDay.TopLeft.Row)
+            Dim objBar As VScrollBar = objDay.Controls.OfType(Of VScrollBar).Single
+            Assert.Equal(objBar.Minimum, objBar.Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RedisplayAndActivation_ReadThePlansAgain()
         P_subOpen(frmREG120.FORM_TYPE.MONTH)
         P_subPlan("999", 3, 1, "13:00", "14:00", "来客", "1", 0)

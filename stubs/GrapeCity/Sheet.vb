@@ -97,6 +97,8 @@ Namespace GrapeCity.Win.ElTabelle
                 While RowList.Count > Math.Max(intRows, 0)
                     RowList.RemoveAt(RowList.Count - 1)
                 End While
+                ' Removed rows take the top row back to the first row that exists.
+                P_subScrollTo(P_intTopColumn, P_intTopRow)
                 While RowList.Count < intRows
                     RowList.Add(P_fncNewRow())
                 End While
