@@ -952,7 +952,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                         '---------------------------------
                         '   Labelオブジェクトへの設定
                         '---------------------------------
-                        lblCell.Size = New Size(G_stcScInfo.eshNoteWidth, G_stcScInfo.eshNoteHeight)     '20-20
+                        lblCell.Size = New Size(G_stcScInfo.eshNoteWidth, G_stcScInfo.eshNoteHeight)     '32-20
                         lblText.Size = New Size(152, G_stcScInfo.eshNoteHeight)      '20
                         lblCell.Location = New Point(clLeft, clTop)
                         lblText.Location = New Point(clLeft + 37, clTop)

@@ -55,6 +55,6 @@ Module modBaseVariable
     Public G_stcScInfo As ScreenInfo = New ScreenInfo With {
         .datDate = Date.Today, .strGroupCd = String.Empty,
         .lblNoteLeft = 8, .lblNoteTop = 4, .lblNoteWidth = 20, .lblNoteHeight = 20, .lblNoteTilt = 24,
-        .eshNoteLeft = 380, .eshNoteTop = 4, .eshNoteWidth = 20, .eshNoteHeight = 20, .eshNoteTilt = 24}
+        .eshNoteLeft = 380, .eshNoteTop = 4, .eshNoteWidth = 32, .eshNoteHeight = 20, .eshNoteTilt = 24}
 
 End Module

@@ -149,6 +149,8 @@ Public Class REF121Tests
         P_subOpen(frmREG120.FORM_TYPE.HOLIDAY)
         Assert.Equal("個人休暇カレンダー", P_frm.Text)
         Assert.Contains(P_frm.pnlNote.Controls.Cast(Of Control), Function(c) c.Text = "休暇")
+        Dim objNote As Control() = P_frm.pnlNote.Controls.Cast(Of Control).ToArray
+        Assert.DoesNotContain(objNote, Function(a) objNote.Any(Function(b) b IsNot a AndAlso a.Bounds.IntersectsWith(b.Bounds)))
         Dim objDay As SheetEx = DaySheet(P_dtMonth.AddDays(11))
         Assert.Equal("00:00-23:59" & vbCrLf & "山田", objDay(0, 1).Text)
         Assert.Equal("00:00-23:59" & vbCrLf & "鈴木", objDay(0, 2).Text)
