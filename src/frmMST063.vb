@@ -265,9 +265,9 @@ Public Class frmMST063
 
                     '全体入力省略チェック
                     If eshList.Item(0, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(1, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
-                        ' The first row with both code and name empty ends the list. Rows below it
-                        ' are neither checked nor saved.
-                        Exit For
+                        ' A row with both code and name empty is skipped, wherever it stands, so
+                        ' blank rows above the data leave the rows below them checked and saved.
+                        Continue For
                     End If
 
                     '空データ時
@@ -369,8 +369,8 @@ Public Class frmMST063
 
             For intRowCnt As Integer = 0 To eshList.MaxRows - 1
                 ' Copies the combo text into the plain FUNC_ID_NM column and swaps which of the
-                ' two is visible, so the export gets plain text. The swap is reversed after the
-                ' export.
+                ' two is visible, so the export gets plain text. Finally reverses the swap, even
+                ' when the export fails.
                 eshList.Item(LIST_COL_NO.FUNC_ID_NM, intRowCnt).Text = eshList.Item(LIST_COL_NO.FUNC_ID, intRowCnt).Text
             Next intRowCnt
 
@@ -381,14 +381,14 @@ Public Class frmMST063
             G_fncExcelOutput(eshList, P_fncGetMasterExcelName())              'Excel出力処理
 
             eshList.Redraw = False
-            eshList.Columns(LIST_COL_NO.FUNC_ID).Hidden = False
-            eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Hidden = True
 
         Catch ex As Exception
             Call G_fncMsgBox(Me.Text & "でエラーが発生しました。" + ControlChars.CrLf + "内容：" + ex.Message, _
                       MsgBoxStyle.Critical, My.Application.Info.Title)
 
         Finally
+            eshList.Columns(LIST_COL_NO.FUNC_ID).Hidden = False
+            eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Hidden = True
             eshList.Redraw = True
             Me.Cursor = Cursors.Default
         End Try
@@ -598,7 +598,7 @@ Public Class frmMST063
 
                 '全体入力省略チェック
                 If eshList.Item(0, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(1, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
-                    Exit For
+                    Continue For
                 End If
 
                 sqlCmd = New System.Text.StringBuilder

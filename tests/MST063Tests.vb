@@ -33,12 +33,12 @@ Public Class MST063Tests
     End Sub
 
     <Fact>
-    Public Sub Register_SavesTheKindsWithTheChosenFunctionNumber()
-        Ui.TypeCell(P_frm.eshList, 0, 2, "3")
-        Ui.TypeCell(P_frm.eshList, 1, 2, "休日出勤")
-        Ui.TypeCell(P_frm.eshList, 3, 2, "16776960")
-        Ui.TypeCell(P_frm.eshList, 4, 2, "0")
-        Ui.TypeCell(P_frm.eshList, 5, 2, "休日出勤")
+    Public Sub Register_SavesTheKindsBelowABlankRowWithTheChosenFunctionNumber()
+        Ui.TypeCell(P_frm.eshList, 0, 3, "3")
+        Ui.TypeCell(P_frm.eshList, 1, 3, "休日出勤")
+        Ui.TypeCell(P_frm.eshList, 3, 3, "16776960")
+        Ui.TypeCell(P_frm.eshList, 4, 3, "0")
+        Ui.TypeCell(P_frm.eshList, 5, 3, "休日出勤")
         Ui.TypeCell(P_frm.eshList, 5, 0, "休暇")
         Ui.Replies.Enqueue(DialogResult.Yes)
         P_frm.btnReg.PerformClick()
