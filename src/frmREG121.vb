@@ -29,6 +29,8 @@ Public Class frmREG121
         WORK_END2
     End Enum
 #End Region
+    ''' <summary>The start date the grid shows, as P_fncDispList last loaded it.</summary>
+    Private P_datDispDay As Date
 
 #Region "イベント処理"
     Private Sub frmREG121_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
@@ -273,6 +275,8 @@ Public Class frmREG121
 
             If P_blnChangeFlg Then
                 If G_fncMsgBox("保存されていません。よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, My.Application.Info.Title) <> MsgBoxResult.Yes Then
+                    ' The edits stay, so the box goes back to the date the grid shows.
+                    idaDispDay.Value = P_datDispDay
                     Exit Sub
                 End If
             End If
@@ -372,10 +376,13 @@ Public Class frmREG121
 
                 Case GrapeCity.Win.ElTabelle.CellNotifyEvents.CellLeaveCommit
                     P_blnChangeFlg = True
+                    ' Only a shift cell (block offset 0 or 3) goes on; a time cell keeps what was
+                    ' typed in it.
+                    If j Mod 3 <> LIST_ROW_NO.WORK_SHIFT1 Then Exit Select
                     eshList.Redraw = False
 
-                    ' The committed cell is taken as a shift cell. Its start and end time cells
-                    ' are the next two rows, j + 1 and j + 2.
+                    ' The committed cell is a shift cell. Its start and end time cells are the
+                    ' next two rows, j + 1 and j + 2.
                     Dim strWorkShift As String = eshList.ActiveCell.Text
 
                     ' A cleared shift goes back to the day-kind colours kept in the column Tag,
@@ -631,6 +638,7 @@ Public Class frmREG121
             ' The shown date goes back to the shared screen info. Load reads it from there, so the
             ' form reopens on the last date shown.
             G_stcScInfo.datDate = dtiDay.Date
+            P_datDispDay = dtiDay.Date
 
             '更新行数を初期化
             eshList.MaxRows = 0
@@ -728,9 +736,11 @@ Public Class frmREG121
 
             datRider = G_objDbClient.ExecuteReader(objSQL.ToString)
             Using datRider
-                ' With no rows the function returns False before the merge and border steps. The
-                ' Finally block still sets the frozen columns and turns redraw back on.
+                ' With no rows the function returns False before the merge and border steps, with
+                ' the emptied grid counted as unchanged. The Finally block still sets the frozen
+                ' columns and turns redraw back on.
                 If datRider.HasRows = False Then
+                    P_blnChangeFlg = False
                     Exit Function
                 End If
 

@@ -51,6 +51,9 @@ Public Class REG121Tests
         Assert.Equal("09:00", P_frm.eshList(2, Block(1) + 1).Text)
         Assert.Equal("18:00", P_frm.eshList(2, Block(1) + 2).Text)
         Assert.Equal(Color.Red.ToArgb, P_frm.eshList(2, Block(1)).BackColor.ToArgb)
+        Ui.TypeCell(P_frm.eshList, 2, Block(1) + 1, "10:00")
+        Assert.Equal({"10:00", "18:00"}, {P_frm.eshList(2, Block(1) + 1).Text, P_frm.eshList(2, Block(1) + 2).Text})
+        Assert.Equal(Color.Red.ToArgb, P_frm.eshList(2, Block(1)).BackColor.ToArgb)
 
         Ui.TypeCell(P_frm.eshList, 2, Block(1), "")
         Assert.Equal("", P_frm.eshList(2, Block(1) + 1).Text)
@@ -115,7 +118,10 @@ Public Class REG121Tests
         Ui.TypeCell(P_frm.eshList, 2, Block(1), "A")
         Ui.Replies.Enqueue(DialogResult.No)
         P_frm.btnForwardMonth.PerformClick()
-        Assert.Equal({"保存されていません。よろしいですか？"}, Ui.Messages)
+        P_frm.idaDispDay.Text = P_dtStart.AddYears(1).ToString("yyyy/MM/dd")
+        Ui.Replies.Enqueue(DialogResult.No)
+        Ui.Leave(P_frm.idaDispDay)
+        Assert.Equal({"保存されていません。よろしいですか？", "保存されていません。よろしいですか？"}, Ui.Messages)
         Assert.Equal(P_dtStart.AddDays(-6), P_frm.idaDispDay.Value.Date)
     End Sub
 

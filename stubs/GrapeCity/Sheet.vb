@@ -619,7 +619,7 @@ Namespace GrapeCity.Win.ElTabelle
             End If
             If objCell.Text = strBefore Then Return True
             RaiseEvent CellNotify(Me, New CellNotifyEventArgs(CellNotifyEvents.DataChanged, objPos))
-            If blnCombo Then RaiseEvent CellNotify(Me, New CellNotifyEventArgs(CellNotifyEvents.CellLeaveCommit, objPos))
+            RaiseEvent CellNotify(Me, New CellNotifyEventArgs(CellNotifyEvents.CellLeaveCommit, objPos))
             Return True
         End Function
 
