@@ -392,9 +392,9 @@ Public Class frmREF122
             If e.Column < 1 OrElse eshList(e.Column + 7, e.Row).Text = "" Then Exit Sub
 
             Dim strParam() As String
-            ' The stored text is the detail block, a comma, then the member name, so part 0 is the
-            ' detail and part 1 the name.
-            strParam = eshList(e.Column + 7, e.Row).Text.Split(CChar(","))
+            ' The stored text is the detail block, a comma, then the member name. It is split at
+            ' the last comma, so part 0 is the detail with any comma of its own and part 1 the name.
+            strParam = RegularExpressions.Regex.Split(eshList(e.Column + 7, e.Row).Text, ",(?=[^,]*$)")
 
             If strParam(0) = "" Then Exit Sub
 

@@ -323,8 +323,6 @@ Public Class frmREF123
                 Cursor = Cursors.WaitCursor
 
                 G_fncElTabelleSaveXlsFile(eshList, "個人予定（日表示）", True, -1, -1, False)
-
-                Cursor = Cursors.Default
             End If
         Catch objException As Exception
             Call G_fncMsgBox(Me.Text & _
@@ -332,6 +330,8 @@ Public Class frmREF123
                     "内容：" & objException.Message, _
                     MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, _
                     My.Application.Info.Title)
+        Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 #End Region
