@@ -1,5 +1,3 @@
-Imports GrapeCity.Win.MultiRow
-Imports TORVAVIK.Win.Base
 Imports TORVAVIK.Common.Utility
 Imports QuaneNo.modBaseVariable
 Imports QuaneNo.modBaseFunction

@@ -3,7 +3,6 @@ Imports System.Text
 Imports TORVAVIK.OleDb
 Imports TORVAVIK.Win
 Imports GrapeCity.Win.ElTabelle
-Imports JRO
 
 ''' <summary>
 ''' Day view of a work group's personal schedules in quarter-hour columns, with a colour legend in

@@ -1,11 +1,6 @@
 Imports System
-Imports ISJ.Base
-Imports ISJ.Common
-Imports ISJ.Win.Controls
 Imports GrapeCity.Win
-Imports GrapeCity.Win.BaseGrid
 Imports GrapeCity.Win.Input
-Imports GrapeCity.Win.MultiRow
 
 Partial Public Class frmREG122
     Inherits frmBase

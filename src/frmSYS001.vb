@@ -1,5 +1,4 @@
 Imports System
-Imports TORVAVIK.Base
 Imports TORVAVIK.Common
 Imports TORVAVIK.Win
 Imports TORVAVIK.Win.Controls
