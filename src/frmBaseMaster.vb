@@ -9,7 +9,7 @@ Public Class frmBaseMaster
     ''' <summary>一覧の編集中（False:読込み中）</summary>
     Protected P_blnEdit As Boolean
     ''' <summary>セルに入った時のテキスト</summary>
-    Protected P_strNoTmp As String
+    Protected P_strEnteredText As String
 
     ''' <summary>マスタのExcel出力ファイル名（画面タイトル）</summary>
     Protected Function P_fncGetMasterExcelName() As String

@@ -125,7 +125,7 @@ Partial Class frmMST062
         Me.eshList.Size = New System.Drawing.Size(936, 546)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.Arrow
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.Arrow
         Me.eshList.TabIndex = 0
         '
         'frmMST062

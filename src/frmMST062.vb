@@ -33,7 +33,7 @@ Public Class frmMST062
             ' The row-header double-click is wired here rather than with Handles, because
             ' RowHeaders is not a WithEvents field. Double-clicking a row header duplicates that
             ' row.
-            AddHandler eshList.RowHeaders.HeaderDoubleClick, New GrapeCity.Win.ElTabelle.ClickEventHandler(AddressOf eshListRowHeaders_HeadersClick)
+            AddHandler eshList.RowHeaders.HeaderDoubleClick, New GrapeCity.Win.ElTabelle.ClickEventHandler(AddressOf eshListRowHeaders_HeaderDoubleClick)
 
             P_fncSheetFormat()
             P_fncDisp()
@@ -91,7 +91,7 @@ Public Class frmMST062
         End Try
     End Sub
 
-    Private Sub eshListRowHeaders_HeadersClick(sender As Object, e As GrapeCity.Win.ElTabelle.ClickEventArgs)
+    Private Sub eshListRowHeaders_HeaderDoubleClick(sender As Object, e As GrapeCity.Win.ElTabelle.ClickEventArgs)
         ' The new row goes directly below the double-clicked row. For example, a double-click on
         ' row index 3 inserts at index 4.
         Dim iCurRow As Integer = e.Row + 1
@@ -152,7 +152,7 @@ Public Class frmMST062
         Try
             ' This keeps the text the cell held when entered. P_fncDisp refreshes it after each
             ' load.
-            Me.P_strNoTmp = eshList.ActiveCell.Text
+            Me.P_strEnteredText = eshList.ActiveCell.Text
         Catch ex As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & vbCrLf & _
                 "内容：" & ex.Message
@@ -472,16 +472,16 @@ Public Class frmMST062
             G_fncSetTextEditor(eshList, LIST_COL_NO.WORK_SHIFT, 1, System.Windows.Forms.ImeMode.Disable, True)
             G_fncSetLabelEditor(eshList, LIST_COL_NO.SAMPLE)
             G_fncSetTextEditor(eshList, LIST_COL_NO.MEMO, 100, System.Windows.Forms.ImeMode.Hiragana, False)
-            Using dateEiditor As New GrapeCity.Win.ElTabelle.Editors.DateEditor
+            Using dateEditor As New GrapeCity.Win.ElTabelle.Editors.DateEditor
                 ' Start and end times are entered and shown as HH:mm, and both columns share this
                 ' one editor.
-                dateEiditor.Format = New GrapeCity.Win.ElTabelle.Editors.DateFormat("HH:mm", "", "")
-                dateEiditor.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("HH:mm", "", "")
+                dateEditor.Format = New GrapeCity.Win.ElTabelle.Editors.DateFormat("HH:mm", "", "")
+                dateEditor.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("HH:mm", "", "")
 
                 eshList.Columns(LIST_COL_NO.START_TIME).ImeMode = System.Windows.Forms.ImeMode.Disable
                 eshList.Columns(LIST_COL_NO.END_TIME).ImeMode = System.Windows.Forms.ImeMode.Disable
-                eshList.Columns(LIST_COL_NO.START_TIME).Editor = dateEiditor
-                eshList.Columns(LIST_COL_NO.END_TIME).Editor = dateEiditor
+                eshList.Columns(LIST_COL_NO.START_TIME).Editor = dateEditor
+                eshList.Columns(LIST_COL_NO.END_TIME).Editor = dateEditor
             End Using
 
             Using numberEditor As New GrapeCity.Win.ElTabelle.Editors.NumberEditor
@@ -558,7 +558,7 @@ Public Class frmMST062
 
             ' Loading fewer than 50 rows pads the grid to 50. Loading more keeps every row.
             If eshList.MaxRows < 50 Then eshList.MaxRows = 50
-            Me.P_strNoTmp = eshList.ActiveCell.Text
+            Me.P_strEnteredText = eshList.ActiveCell.Text
             ' Editing is enabled and the unsaved flag reset only after loading finishes, so the
             ' freshly loaded grid counts as saved.
             Me.P_blnEdit = True

@@ -125,7 +125,7 @@ Partial Class frmMST063
         Me.eshList.Size = New System.Drawing.Size(936, 546)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.表示文字列
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.表示文字列
         Me.eshList.TabIndex = 0
         '
         'frmMST063

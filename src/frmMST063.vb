@@ -32,7 +32,7 @@ Public Class frmMST063
             eshList.Redraw = False
             ' Added here rather than with Handles because the event belongs to the RowHeaders
             ' sub-object.
-            AddHandler eshList.RowHeaders.HeaderDoubleClick, AddressOf eshListRowHeaders_HeadersClick
+            AddHandler eshList.RowHeaders.HeaderDoubleClick, AddressOf eshListRowHeaders_HeaderDoubleClick
             Call P_fncSheetFormat()                         'Sheetの書式設定
             P_fncDisp()
         Catch ex As Exception
@@ -84,7 +84,7 @@ Public Class frmMST063
     '***************************************
     'イベント（eshListRowHeaders）
     '***************************************
-    Private Sub eshListRowHeaders_HeadersClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs)
+    Private Sub eshListRowHeaders_HeaderDoubleClick(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.ClickEventArgs)
         '　行追加
         Dim intDispRowCnt As Integer = e.Row + 1
         Try
@@ -132,7 +132,7 @@ Public Class frmMST063
     Private Sub eshList_EnteredCell(ByVal sender As Object, ByVal e As System.EventArgs) Handles eshList.EnteredCell
         Try
             ' Keeps the text the cell had when it was entered.
-            P_strNoTmp = eshList.ActiveCell.Text
+            P_strEnteredText = eshList.ActiveCell.Text
         Catch ex As Exception
             Call G_fncMsgBox(Me.Text & "でエラーが発生しました。" + ControlChars.CrLf + "内容：" + ex.Message, _
                       MsgBoxStyle.Critical, My.Application.Info.Title)
@@ -533,7 +533,7 @@ Public Class frmMST063
             sqlCmd.Append(Constants.vbCrLf).Append("    ,BMT063.DISP_COLOR")
             sqlCmd.Append(Constants.vbCrLf).Append("    ,BMT063.DISP_FCOLOR")
             sqlCmd.Append(Constants.vbCrLf).Append("    ,BMT063.FUNC_ID")
-            sqlCmd.Append(Constants.vbCrLf).Append("    ,TMP001.VALUE1 AS FUNK_NM")
+            sqlCmd.Append(Constants.vbCrLf).Append("    ,TMP001.VALUE1 AS FUNC_ID_NM")
             sqlCmd.Append(Constants.vbCrLf).Append("    ,BMT063.MEMO")
             sqlCmd.Append(Constants.vbCrLf).Append("FROM (BMT063")
             ' LEFT JOIN keeps master rows whose FUNC_ID has no SAT004 entry. Their name column is
@@ -567,7 +567,7 @@ Public Class frmMST063
 
             ' Editing is enabled and the changed flag cleared only after loading, so a freshly
             ' loaded grid counts as saved.
-            P_strNoTmp = eshList.ActiveCell.Text
+            P_strEnteredText = eshList.ActiveCell.Text
             P_blnEdit = True
             F_UpdateFlg = False
 

@@ -712,19 +712,19 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
     ''' frmREG120配下のSheetExすべてを再描画する
     ''' </summary>
     ''' <param name="ht">sheet対象ハッシュ</param>
-    ''' <param name="blnRedrow">再描画フラグ（True:再描画する False:再描画しない）</param>
+    ''' <param name="blnRedraw">再描画フラグ（True:再描画する False:再描画しない）</param>
     ''' <returns>処理状態 True:正常、False:異常</returns>
     ''' <remarks></remarks>
     ''' <history>
     '''  2009.03.23 母体作成
     ''' </history>
-    Private Function P_fncSheetAllRedrow(ByVal ht As Hashtable,
-                                      ByVal blnRedrow As Boolean) As Boolean
+    Private Function P_fncSheetAllRedraw(ByVal ht As Hashtable,
+                                      ByVal blnRedraw As Boolean) As Boolean
         Try
             For Each eshTarget As GrapeCity.Win.ElTabelle.Sheet In ht.Values
                 ' Redraw False suspends painting during bulk changes. Callers must restore True,
                 ' as P_fncDisp and P_fncAllSheetClear do in Finally.
-                eshTarget.Redraw = blnRedrow
+                eshTarget.Redraw = blnRedraw
             Next
         Catch ex As Exception
             Throw
@@ -743,14 +743,14 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
     Private Function P_fncAllSheetClear(ByVal ht As Hashtable) As Boolean
         Try
             ' Painting is resumed in Finally even if formatting a sheet throws.
-            P_fncSheetAllRedrow(ht, False)
+            P_fncSheetAllRedraw(ht, False)
             For Each eshTarget As GrapeCity.Win.ElTabelle.Sheet In ht.Values
                 Me.P_fncSheetFormat(eshTarget)
             Next
         Catch ex As Exception
             Throw
         Finally
-            P_fncSheetAllRedrow(ht, True)
+            P_fncSheetAllRedraw(ht, True)
         End Try
     End Function
 
@@ -912,11 +912,11 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                     '座標設定
                     lngI += 1
                     ' Three legend entries fit per line. After every third entry the position
-                    ' returns to the left and moves down by lblNoteTilt; otherwise it steps right
-                    ' by six mark widths. Each text label sits 40 pixels right of its mark.
+                    ' returns to the left and moves down by lblNoteLineStep; otherwise it steps
+                    ' right by six mark widths. Each text label sits 40 pixels right of its mark.
                     If lngI Mod 3 = 0 Then
                         clLeft = G_stcScInfo.lblNoteLeft
-                        clTop = clTop + G_stcScInfo.lblNoteTilt
+                        clTop = clTop + G_stcScInfo.lblNoteLineStep
                     Else
                         clLeft = clLeft + G_stcScInfo.lblNoteWidth * 6
                     End If
@@ -972,7 +972,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                         ' The holiday legend puts two entries per line.
                         If lngI Mod 2 = 0 Then
                             clLeft = G_stcScInfo.eshNoteLeft
-                            clTop = clTop + G_stcScInfo.eshNoteTilt
+                            clTop = clTop + G_stcScInfo.eshNoteLineStep
                         Else
                             clLeft = clLeft + G_stcScInfo.eshNoteWidth * 6
                         End If
@@ -1021,7 +1021,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
                 End If
             Next
             '画面クリア
-            P_fncSheetAllRedrow(objSheets, False)
+            P_fncSheetAllRedraw(objSheets, False)
             For Each eshTarget In objSheets.Values
                 Me.P_fncSheetFormat(eshTarget)
             Next
@@ -1179,7 +1179,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
         Finally
             ' Runs on every exit path, including the early Exit Function calls, so sheets never
             ' stay with Redraw off.
-            P_fncSheetAllRedrow(objSheets, True)
+            P_fncSheetAllRedraw(objSheets, True)
         End Try
 
     End Function

@@ -112,7 +112,7 @@ Partial Class frmREF122
         Me.eshList.Size = New System.Drawing.Size(988, 492)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.String
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.String
         Me.eshList.TabIndex = 8
         '
         'pnlRunButton

@@ -69,7 +69,7 @@ Public Class frmREF122
     ''' <remarks>
     ''' Created 2009/09/08 BASE対応
     ''' </remarks>
-    Private Sub frmREF123_Deactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+    Private Sub frmREF122_Deactivate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Try
             'フォーカス移動時にチップを閉じる
             G_stcScInfo.objTip.CloseTip()

@@ -67,7 +67,7 @@ Partial Class frmREF123
         Me.eshList.Size = New System.Drawing.Size(988, 495)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.none
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.none
         Me.eshList.TabIndex = 9
         '
         'Label1

@@ -715,7 +715,7 @@ Public Class frmREF123
 
         Dim intCol As Integer
         Dim intHour As Integer
-        Dim intMinit As Integer
+        Dim intMinute As Integer
 
         Try
             ' 1 is returned for a blank time and for any failure below.
@@ -726,34 +726,34 @@ Public Class frmREF123
             ' Hours are read from characters 0–1 and minutes from 3–4, as in "09:38". A shorter or
             ' non-numeric string throws, the error box is shown and the result stays 1.
             intHour = CType(strTime.Substring(0, 2), Integer)
-            intMinit = CType(strTime.Substring(3, 2), Integer)
+            intMinute = CType(strTime.Substring(3, 2), Integer)
 
             ' Any code other than 1 or 2, including the default 3, uses the eight-minute rule
             ' below.
             Select Case bytCode
                 Case 1
                     '15分単位で切り捨て
-                    intCol = Fix(intMinit / 15)
+                    intCol = Fix(intMinute / 15)
                 Case 2
                     '15分単位で切り上げ
-                    intCol = Math.Ceiling(intMinit / 15)
+                    intCol = Math.Ceiling(intMinute / 15)
                 Case Else
                     '15分単位で８分以上切り上げ
-                    Select Case intMinit
+                    Select Case intMinute
                         Case Is > 45
-                            If (intMinit - 45) > 7 Then
+                            If (intMinute - 45) > 7 Then
                                 intCol = 4
                             Else
                                 intCol = 3
                             End If
                         Case Is > 30
-                            If (intMinit - 30) > 7 Then
+                            If (intMinute - 30) > 7 Then
                                 intCol = 3
                             Else
                                 intCol = 2
                             End If
                         Case Is > 15
-                            If (intMinit - 15) > 7 Then
+                            If (intMinute - 15) > 7 Then
                                 intCol = 2
                             Else
                                 intCol = 1

@@ -527,7 +527,7 @@ Partial Class frmREG121
         Me.eshList.Size = New System.Drawing.Size(940, 452)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.Display
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.Display
         Me.eshList.TabIndex = 29
         '
         'frmREG121

@@ -363,8 +363,8 @@ Public Class frmREG121
     Private Sub eshList_CellNotify(ByVal sender As Object, ByVal e As GrapeCity.Win.ElTabelle.CellNotifyEventArgs) Handles eshList.CellNotify
         Dim j As Integer = e.Position.Row
         Dim i As Integer = e.Position.Column
-        Dim tmyColor As Color
-        Dim tmyForeColor As Color
+        Dim objBackColor As Color
+        Dim objForeColor As Color
 
         Try
             Select Case e.Name
@@ -395,10 +395,10 @@ Public Class frmREG121
                         eshList(i, j + 2).Value = Nothing
                     Else
                         '見出し部色設定
-                        Dim tmpWk As String
-                        tmpWk = String.Empty
-                        tmyColor = Nothing
-                        tmyForeColor = Nothing
+                        Dim strTimeRange As String
+                        strTimeRange = String.Empty
+                        objBackColor = Nothing
+                        objForeColor = Nothing
 
                         'パネルコントロールをループ
                         For Each ctlItem As Control In pnlNote.Controls
@@ -411,25 +411,25 @@ Public Class frmREG121
                             ' named in P_fncCreateNote.
                             Select Case True
                                 Case ctlItem.Name.CompareTo(strWorkShift & "_TIME") = 0
-                                    tmpWk = ctlItem.Text
+                                    strTimeRange = ctlItem.Text
                                 Case ctlItem.Name.CompareTo(strWorkShift) = 0
-                                    tmyColor = ctlItem.BackColor
-                                    tmyForeColor = ctlItem.ForeColor
+                                    objBackColor = ctlItem.BackColor
+                                    objForeColor = ctlItem.ForeColor
                                 Case Else
                                     Continue For
                             End Select
                         Next
 
-                        eshList(i, j).BackColor = tmyColor
-                        eshList(i, j).ForeColor = tmyForeColor
+                        eshList(i, j).BackColor = objBackColor
+                        eshList(i, j).ForeColor = objForeColor
 
                         ' The legend time text is "START-END", as joined in P_fncCreateNote.
                         ' Example: "09:00-18:00" puts "09:00" in the start row and "18:00" in the
-                        ' end row. Text without a hyphen splits into one piece, so co(1) throws
+                        ' end row. Text without a hyphen splits into one piece, so strTimes(1) throws
                         ' and the Catch reports it.
-                        Dim co() As String = tmpWk.Split(New Char() {"-"c})
-                        eshList(i, j + 1).Value = co(0)
-                        eshList(i, j + 2).Value = co(1)
+                        Dim strTimes() As String = strTimeRange.Split(New Char() {"-"c})
+                        eshList(i, j + 1).Value = strTimes(0)
+                        eshList(i, j + 2).Value = strTimes(1)
                     End If
             End Select
 
@@ -469,7 +469,7 @@ Public Class frmREG121
 
         Try
             Dim objSQL As New System.Text.StringBuilder
-            Dim datRider As System.Data.Common.DbDataReader
+            Dim dbReader As System.Data.Common.DbDataReader
             Dim objLabel, objLabel2 As TORVAVIK.Win.Controls.LabelEx
 
             With objSQL
@@ -488,9 +488,9 @@ Public Class frmREG121
             intTop = 4
             i = 0
 
-            datRider = G_objDbClient.ExecuteReader(objSQL.ToString)
-            Using datRider
-                Do While datRider.Read
+            dbReader = G_objDbClient.ExecuteReader(objSQL.ToString)
+            Using dbReader
+                Do While dbReader.Read
 
                     '備考表示用コントロール作成
                     objLabel = New TORVAVIK.Win.Controls.LabelEx
@@ -508,12 +508,12 @@ Public Class frmREG121
                     objLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                     objLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
 
-                    objLabel2.Text = datRider("VALUE1").ToString
+                    objLabel2.Text = dbReader("VALUE1").ToString
 
                     ' VALUE2 and VALUE3 are Win32 colour integers, 0x00BBGGRR, as read by
                     ' ColorTranslator.FromWin32.
-                    objLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("VALUE2")))
-                    objLabel.ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("VALUE3")))
+                    objLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("VALUE2")))
+                    objLabel.ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("VALUE3")))
                     objLabel2.BackColor = obj.BackColor
 
                     '追加
@@ -554,9 +554,9 @@ Public Class frmREG121
             intTop = 4
             i = 0
 
-            datRider = G_objDbClient.ExecuteReader(objSQL.ToString)
-            Using datRider
-                Do While datRider.Read
+            dbReader = G_objDbClient.ExecuteReader(objSQL.ToString)
+            Using dbReader
+                Do While dbReader.Read
 
                     '備考表示用コントロール作成
                     objLabel = New TORVAVIK.Win.Controls.LabelEx
@@ -574,18 +574,18 @@ Public Class frmREG121
                     objLabel.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                     objLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
 
-                    objLabel.Text = datRider("WORK_SHIFT").ToString
+                    objLabel.Text = dbReader("WORK_SHIFT").ToString
                     ' CellNotify splits this text at the hyphen to fill the start and end rows.
-                    objLabel2.Text = datRider("START_TIME").ToString & "-" & datRider("END_TIME").ToString
+                    objLabel2.Text = dbReader("START_TIME").ToString & "-" & dbReader("END_TIME").ToString
 
-                    objLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("DISP_COLOR")))
-                    objLabel.ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("DISP_FCOLOR")))
+                    objLabel.BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("DISP_COLOR")))
+                    objLabel.ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("DISP_FCOLOR")))
 
                     ' CellNotify and P_fncListEntryCheck search for these names. The shift code
                     ' must equal the text picked in the grid combo, which is filled from the same
                     ' BMT062 column.
-                    objLabel.Name = datRider("WORK_SHIFT").ToString
-                    objLabel2.Name = datRider("WORK_SHIFT").ToString & "_TIME"
+                    objLabel.Name = dbReader("WORK_SHIFT").ToString
+                    objLabel2.Name = dbReader("WORK_SHIFT").ToString & "_TIME"
 
                     '追加
                     obj.Controls.Add(objLabel)
@@ -617,19 +617,19 @@ Public Class frmREG121
 
         Try
             Dim objSQL As New System.Text.StringBuilder
-            Dim datRider As System.Data.Common.DbDataReader
+            Dim dbReader As System.Data.Common.DbDataReader
             Dim datCWork As Date
             Dim datWork As Date
             Dim intColIndex As Integer
 
             Dim EditLabel As GrapeCity.Win.ElTabelle.Editors.LabelEditor
             Dim dateEdit As GrapeCity.Win.ElTabelle.Editors.DateEditor
-            Dim strWkUsercd As String
-            Dim tmpKeyColumns As ArrayList
+            Dim strLastUserCd As String
+            Dim objDayColors As ArrayList
             Dim i As Integer
-            Dim datCol As Integer
-            Dim datRow As Integer
-            Dim tmpCtlNmWc As String
+            Dim intBlockRow As Integer
+            Dim intDayColumn As Integer
+            Dim strHeaderText As String
             Dim j As Integer
 
             'フォメット設定(NULL)
@@ -734,19 +734,19 @@ Public Class frmREG121
 
             j = 0
 
-            datRider = G_objDbClient.ExecuteReader(objSQL.ToString)
-            Using datRider
+            dbReader = G_objDbClient.ExecuteReader(objSQL.ToString)
+            Using dbReader
                 ' With no rows the function returns False before the merge and border steps, with
                 ' the emptied grid counted as unchanged. The Finally block still sets the frozen
                 ' columns and turns redraw back on.
-                If datRider.HasRows = False Then
+                If dbReader.HasRows = False Then
                     P_blnChangeFlg = False
                     Exit Function
                 End If
 
-                strWkUsercd = String.Empty
+                strLastUserCd = String.Empty
                 intColIndex = 0
-                datCol = 0     '選択行
+                intBlockRow = 0     '選択行
                 datWork = Nothing
                 EditLabel = New GrapeCity.Win.ElTabelle.Editors.LabelEditor
                 EditLabel.WordWrap = False
@@ -756,78 +756,77 @@ Public Class frmREG121
                 dateEdit.Format = New GrapeCity.Win.ElTabelle.Editors.DateFormat("HH:mm", "", "")
                 dateEdit.DisplayFormat = New GrapeCity.Win.ElTabelle.Editors.DateDisplayFormat("HH:mm", "", "")
                 dateEdit.HighlightText = GrapeCity.Win.ElTabelle.Editors.HighlightText.All
-                Do While datRider.Read
+                Do While dbReader.Read
 
                     ' datWork is set once, from the very first row, and every column offset is
                     ' measured from it.
                     If datWork.Equals(Date.MinValue) Then
-                        datWork = UtilDate.ToDate(datRider("HOLIDAY"))
+                        datWork = UtilDate.ToDate(dbReader("HOLIDAY"))
                     End If
 
-                    datCWork = UtilDate.ToDate(datRider("HOLIDAY"))
+                    datCWork = UtilDate.ToDate(dbReader("HOLIDAY"))
 
                     'ユーザー変わり目?
-                    If Not datRider("USER_CD").ToString.CompareTo(strWkUsercd) = 0 Then
+                    If Not dbReader("USER_CD").ToString.CompareTo(strLastUserCd) = 0 Then
                         ' Before the first user MaxRows is 0, so there is no earlier block to
                         ' merge.
                         If eshSheet.MaxRows > 0 Then
-                            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_CD, datCol, LIST_COL_NO.USER_CD, eshSheet.MaxRows - 1))
-                            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, datCol, LIST_COL_NO.USER_NM, eshSheet.MaxRows - 1))
-                            ' datCol holds the first row of the current block, not a column.
-                            datCol = eshSheet.MaxRows
+                            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_CD, intBlockRow, LIST_COL_NO.USER_CD, eshSheet.MaxRows - 1))
+                            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, intBlockRow, LIST_COL_NO.USER_NM, eshSheet.MaxRows - 1))
+                            intBlockRow = eshSheet.MaxRows
                         End If
 
                         '行数追加
                         eshSheet.MaxRows += 6
                         ' Shift rows get the combo editor that P_fncSheetFormat built and kept in
                         ' the sheet Tag, so that function has to run before this one.
-                        eshSheet.Rows(datCol + LIST_ROW_NO.WORK_SHIFT1).Editor = eshSheet.Tag
-                        eshSheet.Rows(datCol + LIST_ROW_NO.WORK_SHIFT2).Editor = eshSheet.Tag
+                        eshSheet.Rows(intBlockRow + LIST_ROW_NO.WORK_SHIFT1).Editor = eshSheet.Tag
+                        eshSheet.Rows(intBlockRow + LIST_ROW_NO.WORK_SHIFT2).Editor = eshSheet.Tag
 
-                        eshSheet(LIST_COL_NO.USER_CD, datCol).Editor = EditLabel.Clone
-                        eshSheet(LIST_COL_NO.USER_NM, datCol).Editor = EditLabel.Clone
+                        eshSheet(LIST_COL_NO.USER_CD, intBlockRow).Editor = EditLabel.Clone
+                        eshSheet(LIST_COL_NO.USER_NM, intBlockRow).Editor = EditLabel.Clone
 
-                        eshSheet(LIST_COL_NO.USER_CD, datCol).Text = datRider("USER_CD").ToString
-                        eshSheet(LIST_COL_NO.USER_NM, datCol).Text = datRider("USER_NM").ToString
+                        eshSheet(LIST_COL_NO.USER_CD, intBlockRow).Text = dbReader("USER_CD").ToString
+                        eshSheet(LIST_COL_NO.USER_NM, intBlockRow).Text = dbReader("USER_NM").ToString
 
 
-                        eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, datCol, LIST_COL_NO.USER_NM, datCol), _
+                        eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, intBlockRow, LIST_COL_NO.USER_NM, intBlockRow), _
                                            New GrapeCity.Win.ElTabelle.BorderLine(Color.Black, GrapeCity.Win.ElTabelle.BorderLineStyle.Double), GrapeCity.Win.ElTabelle.Borders.Left)
 
-                        For i = datCol To eshSheet.MaxRows - 1
+                        For i = intBlockRow To eshSheet.MaxRows - 1
                             eshSheet.Rows(i).AlignHorizontal = GrapeCity.Win.ElTabelle.AlignHorizontal.Center
                         Next
                     End If
 
-                    ' Day columns are added only while the first block is being filled (datCol =
-                    ' 0), one per row read. Later users land in these same columns through
-                    ' intColIndex, so every user needs the same dates; the BMT012 × BMT001 cross
-                    ' join gives that.
-                    If datCol = 0 Then
-                        datRow = 0
-                        tmpCtlNmWc = String.Empty
-                        tmpKeyColumns = New ArrayList
+                    ' Day columns are added only while the first block is being filled
+                    ' (intBlockRow = 0), one per row read. Later users land in these same columns
+                    ' through intColIndex, so every user needs the same dates; the BMT012 × BMT001
+                    ' cross join gives that.
+                    If intBlockRow = 0 Then
+                        intDayColumn = 0
+                        strHeaderText = String.Empty
+                        objDayColors = New ArrayList
 
                         eshSheet.MaxColumns += 1
-                        datRow = eshSheet.MaxColumns - 1
+                        intDayColumn = eshSheet.MaxColumns - 1
                         '項目幅
-                        eshSheet.Columns(datRow).Width = 92
+                        eshSheet.Columns(intDayColumn).Width = 92
                         'マスタDBの背景色／文字色設定
-                        tmpKeyColumns.Clear()
-                        tmpKeyColumns.Add(UtilNumber.ToInt(datRider("MST_B_COLOR")))
-                        tmpKeyColumns.Add(UtilNumber.ToInt(datRider("MST_F_COLOR")))
-                        eshSheet.Columns(datRow).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(tmpKeyColumns(0)))
-                        eshSheet.Columns(datRow).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(tmpKeyColumns(1)))
+                        objDayColors.Clear()
+                        objDayColors.Add(UtilNumber.ToInt(dbReader("MST_B_COLOR")))
+                        objDayColors.Add(UtilNumber.ToInt(dbReader("MST_F_COLOR")))
+                        eshSheet.Columns(intDayColumn).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(objDayColors(0)))
+                        eshSheet.Columns(intDayColumn).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(objDayColors(1)))
 
                         ' The column Tag keeps the day kind's Win32 back and fore colours as [0]
                         ' and [1]. CellNotify and the entry check use it to restore a cell's
                         ' colour when its shift is removed.
-                        eshSheet.Columns(datRow).Tag = tmpKeyColumns.Clone
+                        eshSheet.Columns(intDayColumn).Tag = objDayColors.Clone
 
                         ' Two-line header, "MM/dd" and "(ddd)". P_fncInsert rebuilds the date from
                         ' this text, and the entry check strips the line break for messages.
-                        tmpCtlNmWc = datCWork.ToString("MM/dd") & vbNewLine & datCWork.ToString("(ddd)")
-                        eshSheet.ColumnHeaders(datRow).Value = tmpCtlNmWc
+                        strHeaderText = datCWork.ToString("MM/dd") & vbNewLine & datCWork.ToString("(ddd)")
+                        eshSheet.ColumnHeaders(intDayColumn).Value = strHeaderText
                     End If
 
                     '日付差計算
@@ -835,35 +834,35 @@ Public Class frmREG121
 
                     ' Time rows (block offsets 1, 2, 4 and 5) use the HH:mm date editor, and all
                     ' of them share this one editor instance.
-                    eshSheet(START_COL + intColIndex, datCol + 1).Editor = dateEdit
-                    eshSheet(START_COL + intColIndex, datCol + 2).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + 1).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + 2).Editor = dateEdit
 
-                    eshSheet(START_COL + intColIndex, datCol + 4).Editor = dateEdit
-                    eshSheet(START_COL + intColIndex, datCol + 5).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + 4).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + 5).Editor = dateEdit
 
 
-                    strWkUsercd = datRider("USER_CD").ToString()
+                    strLastUserCd = dbReader("USER_CD").ToString()
 
                     'データ取得
-                    If datRider("WORK_SHIFT1").ToString().CompareTo(String.Empty) = 0 Then
+                    If dbReader("WORK_SHIFT1").ToString().CompareTo(String.Empty) = 0 Then
                         GoTo Next_Data
                     End If
 
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT1).Text = datRider("WORK_SHIFT1").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_START1).Text = datRider("WORK_START1").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_END1).Text = datRider("WORK_END1").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT1).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("SHIFT1_B_COLOR")))
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT1).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("SHIFT1_F_COLOR")))
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT1).Text = dbReader("WORK_SHIFT1").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_START1).Text = dbReader("WORK_START1").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_END1).Text = dbReader("WORK_END1").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT1).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("SHIFT1_B_COLOR")))
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT1).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("SHIFT1_F_COLOR")))
 
-                    If datRider("WORK_SHIFT2").ToString().CompareTo(String.Empty) = 0 Then
+                    If dbReader("WORK_SHIFT2").ToString().CompareTo(String.Empty) = 0 Then
                         GoTo Next_Data
                     End If
 
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT2).Text = datRider("WORK_SHIFT2").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_START2).Text = datRider("WORK_START2").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_END2).Text = datRider("WORK_END2").ToString()
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT2).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("SHIFT2_B_COLOR")))
-                    eshSheet(START_COL + intColIndex, datCol + LIST_ROW_NO.WORK_SHIFT2).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(datRider("SHIFT2_F_COLOR")))
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT2).Text = dbReader("WORK_SHIFT2").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_START2).Text = dbReader("WORK_START2").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_END2).Text = dbReader("WORK_END2").ToString()
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT2).BackColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("SHIFT2_B_COLOR")))
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_SHIFT2).ForeColor = System.Drawing.ColorTranslator.FromWin32(UtilNumber.ToInt(dbReader("SHIFT2_F_COLOR")))
 Next_Data:
                 Loop
 
@@ -874,8 +873,8 @@ Next_Data:
 
             ' The loop merges a block's code and name cells only when the next user starts, so the
             ' last block is merged here.
-            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_CD, datCol, LIST_COL_NO.USER_CD, eshSheet.MaxRows - 1))
-            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, datCol, LIST_COL_NO.USER_NM, eshSheet.MaxRows - 1))
+            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_CD, intBlockRow, LIST_COL_NO.USER_CD, eshSheet.MaxRows - 1))
+            eshSheet.Merge(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.USER_NM, intBlockRow, LIST_COL_NO.USER_NM, eshSheet.MaxRows - 1))
 
             '線（グリッド）表示設定
             eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.START_POS, 0, eshSheet.MaxColumns - 1, eshSheet.MaxRows - 1), _
@@ -960,12 +959,12 @@ Next_Data:
                 ' and P_fncInsert stores no row for a day whose shift 1 is blank.
                 cboList.Items.Add("")
 
-                Dim rtRider As System.Data.Common.DbDataReader
-                rtRider = G_objDbClient.ExecuteReader("SELECT WORK_SHIFT FROM BMT062 WHERE DEL_FLG = 0 ORDER BY OUT_ORDER, WORK_SHIFT")
+                Dim dbReader As System.Data.Common.DbDataReader
+                dbReader = G_objDbClient.ExecuteReader("SELECT WORK_SHIFT FROM BMT062 WHERE DEL_FLG = 0 ORDER BY OUT_ORDER, WORK_SHIFT")
 
-                Using rtRider
-                    Do While rtRider.Read
-                        cboList.Items.Add(rtRider("WORK_SHIFT").ToString)
+                Using dbReader
+                    Do While dbReader.Read
+                        cboList.Items.Add(dbReader("WORK_SHIFT").ToString)
                     Loop
                 End Using
                 ' A clone is kept because the Using block disposes cboList. P_fncDispList assigns
@@ -983,10 +982,10 @@ Next_Data:
     ''' only on failure.
     ''' </summary>
     Private Function P_fncListEntryCheck(ByVal eshSheet As TORVAVIK.Win.Controls.SheetEx, ByVal dtPrm As Date) As Hashtable
-        Dim dtTimeF As Date
-        Dim dtTimeT As Date
-        Dim strStF As String
-        Dim strStT As String
+        Dim dtStart1 As Date
+        Dim dtStart2 As Date
+        Dim strShift1 As String
+        Dim strShift2 As String
         Dim objColor As ArrayList
         Dim objCtrl As Control
 
@@ -1001,18 +1000,18 @@ Next_Data:
             For i As Integer = LIST_COL_NO.START_POS To eshSheet.MaxColumns - 1
                 ' j steps to the first row of each six-row employee block.
                 For j As Integer = 0 To eshSheet.MaxRows - 1 Step 6
-                    strStF = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT1).Text
-                    strStT = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT2).Text
+                    strShift1 = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT1).Text
+                    strShift2 = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT2).Text
                     ' A shift 2 without a shift 1 is moved up before checking. Its three cells are
                     ' copied into the shift 1 rows, coloured from the legend and emptied below.
                     ' This changes the sheet even if a later check fails.
-                    If strStF.CompareTo(String.Empty) = 0 AndAlso strStT.CompareTo(String.Empty) <> 0 Then
+                    If strShift1.CompareTo(String.Empty) = 0 AndAlso strShift2.CompareTo(String.Empty) <> 0 Then
                         For Each objCtrl In pnlNote.Controls
                             '型がLabelEx の場合のみ処理を行う
                             If Not TypeOf objCtrl Is TORVAVIK.Win.Controls.LabelEx Then
                                 Continue For
                             End If
-                            If objCtrl.Name.CompareTo(strStT) <> 0 Then
+                            If objCtrl.Name.CompareTo(strShift2) <> 0 Then
                                 Continue For
                             End If
                             eshSheet(i, j).BackColor = objCtrl.BackColor
@@ -1021,7 +1020,7 @@ Next_Data:
                         ' Copies the values of rows j + 3 to j + 5 onto rows j to j + 2.
                         eshSheet.Copy(New GrapeCity.Win.ElTabelle.Range(i, j + LIST_ROW_NO.WORK_SHIFT2, i, j + LIST_ROW_NO.WORK_END2), _
                                  New GrapeCity.Win.ElTabelle.Position(i, j), GrapeCity.Win.ElTabelle.DataTransferMode.Values)
-                        eshSheet(i, j).Text = strStT
+                        eshSheet(i, j).Text = strShift2
                         eshSheet.Fill(New GrapeCity.Win.ElTabelle.Range(i, j + LIST_ROW_NO.WORK_SHIFT2, i, j + LIST_ROW_NO.WORK_END2), Nothing)
 
                         ' The emptied shift 2 cell takes the day kind's background from the column
@@ -1039,11 +1038,11 @@ Next_Data:
             '-----------------------------------
             For i As Integer = LIST_COL_NO.START_POS To eshSheet.MaxColumns - 1
                 For j As Integer = 0 To eshSheet.MaxRows - 1 Step 6
-                    strStF = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT1).Text
+                    strShift1 = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT1).Text
 
                     ' After the first pass, an empty shift 1 means the whole day is empty, so
                     ' there is nothing to check.
-                    If String.IsNullOrEmpty(strStF) Then
+                    If String.IsNullOrEmpty(strShift1) Then
                         Continue For
                     End If
 
@@ -1059,8 +1058,8 @@ Next_Data:
                         Exit Function
                     End If
 
-                    strStT = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT2).Text
-                    If String.IsNullOrEmpty(strStT) Then
+                    strShift2 = eshSheet(i, j + LIST_ROW_NO.WORK_SHIFT2).Text
+                    If String.IsNullOrEmpty(strShift2) Then
                         Continue For
                     End If
 
@@ -1076,7 +1075,7 @@ Next_Data:
                     End If
 
                     ' The same shift code in both slots is rejected.
-                    If strStF.CompareTo(strStT) = 0 Then
+                    If strShift1.CompareTo(strShift2) = 0 Then
                         P_fncListEntryCheck.Item("ROW") = j
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "が誤っています。")
@@ -1086,10 +1085,10 @@ Next_Data:
                     End If
 
                     '日付チェック
-                    dtTimeF = UtilDate.ToDate(dtPrm.AddDays(i).ToString("yyyy/MM/dd") & " " & eshSheet(i, j + LIST_ROW_NO.WORK_START1).Text)
-                    dtTimeT = UtilDate.ToDate(dtPrm.AddDays(i).ToString("yyyy/MM/dd") & " " & eshSheet(i, j + LIST_ROW_NO.WORK_START2).Text)
+                    dtStart1 = UtilDate.ToDate(dtPrm.AddDays(i).ToString("yyyy/MM/dd") & " " & eshSheet(i, j + LIST_ROW_NO.WORK_START1).Text)
+                    dtStart2 = UtilDate.ToDate(dtPrm.AddDays(i).ToString("yyyy/MM/dd") & " " & eshSheet(i, j + LIST_ROW_NO.WORK_START2).Text)
 
-                    If dtTimeF.CompareTo(dtTimeT) > 0 Then
+                    If dtStart1.CompareTo(dtStart2) > 0 Then
                         P_fncListEntryCheck.Item("ROW") = j
                         P_fncListEntryCheck.Add("COL", i)
                         P_fncListEntryCheck.Add("MSG_CD", "日付が正しくありません。")
@@ -1226,7 +1225,7 @@ Next_Data:
 
         Try
             Dim objSQL As New System.Text.StringBuilder
-            Dim datRider As System.Data.Common.DbDataReader
+            Dim dbReader As System.Data.Common.DbDataReader
 
             With objSQL
                 .Append(vbCrLf).Append("SELECT")
@@ -1234,10 +1233,10 @@ Next_Data:
                 .Append(vbCrLf).Append("FROM BMT001")
                 .Append(vbCrLf).Append("WHERE USER_CD = ").Append(UtilString.ToSql(strCode))
             End With
-            datRider = G_objDbClient.ExecuteReader(objSQL.ToString)
-            Using datRider
-                If datRider.Read Then
-                    P_fncGetUsrToSec = datRider("CODE").ToString
+            dbReader = G_objDbClient.ExecuteReader(objSQL.ToString)
+            Using dbReader
+                If dbReader.Read Then
+                    P_fncGetUsrToSec = dbReader("CODE").ToString
                 End If
             End Using
         Catch ex As Exception

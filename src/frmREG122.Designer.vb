@@ -220,7 +220,7 @@ Partial Class frmREG122
         Me.eshList.Size = New System.Drawing.Size(343, 520)
         Me.eshList.SortAscString = "▲"
         Me.eshList.SortDescString = "▼"
-        Me.eshList.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.UpDown
+        Me.eshList.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.UpDown
         Me.eshList.TabIndex = 2
         '
         'spcContents
@@ -255,7 +255,7 @@ Partial Class frmREG122
         Me.eshView.Size = New System.Drawing.Size(580, 216)
         Me.eshView.SortAscString = "▲"
         Me.eshView.SortDescString = "▼"
-        Me.eshView.SrotString = TORVAVIK.Win.Controls.SheetEx.SrotStrings.UpDown
+        Me.eshView.SortString = TORVAVIK.Win.Controls.SheetEx.SortStrings.UpDown
         Me.eshView.TabIndex = 4
         '
         'lblInfo

@@ -243,7 +243,7 @@ Partial Public Class frmREG122
                     ' WORK_START2/WORK_END2.
                     For lngDetailCount = 1 To 2
                         stcPos.Clear()
-                        ' intMaxColum is the last column index, so no range runs past the sheet.
+                        ' intMaxColumn is the last column index, so no range runs past the sheet.
                         stcPos = P_fncGetPos(stcPrmPlanInfo.dtPlanDt.Date, dbReader("WORK_START" & lngDetailCount.ToString), dbReader("WORK_END" & lngDetailCount.ToString), eshSheet.MaxColumns - 1)
 
                         If stcPos.blnExists Then
@@ -400,14 +400,14 @@ Partial Public Class frmREG122
             Dim objMove As Object
             objMove = Nothing
             '左端に移動//
-            Dim P_SheetClmMin As Integer
-            P_SheetClmMin = 19
+            Dim intMorningColumn As Integer
+            intMorningColumn = 19
             '先頭にアクティブセルを設定//
             eshSheet.ActivePosition = New Position(1, 0)
             eshSheet.ActivePosition = New Position(0, 0)
             ' Under the P_fncGetPos layout column 19 is the 09:00 half hour, so the view opens
             ' scrolled to the morning.
-            eshSheet.TopLeft = New Position(P_SheetClmMin, 0)
+            eshSheet.TopLeft = New Position(intMorningColumn, 0)
             objMove = Nothing
 
         Catch ex As Exception
@@ -446,13 +446,13 @@ Partial Public Class frmREG122
     ''' <param name="dtBaseDay"></param>
     ''' <param name="objSDay"></param>
     ''' <param name="objEDay"></param>
-    ''' <param name="intMaxColum"></param>
+    ''' <param name="intMaxColumn"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function P_fncGetPos(ByVal dtBaseDay As Date, _
                                             ByVal objSDay As Object, _
                                             ByVal objEDay As Object, _
-                                            ByVal intMaxColum As Integer) As POS
+                                            ByVal intMaxColumn As Integer) As POS
 
         Dim intNum As Integer '度数
         Dim intMin As Integer '分
@@ -497,9 +497,9 @@ Partial Public Class frmREG122
 
             'intStartの補正//
             If intValue < 1 Then intValue = 1
-            ' Clamping keeps the start within the time columns 1 to intMaxColum, because column 0
+            ' Clamping keeps the start within the time columns 1 to intMaxColumn, because column 0
             ' holds the row label.
-            If intValue > intMaxColum Then intValue = intMaxColum
+            If intValue > intMaxColumn Then intValue = intMaxColumn
 
             P_fncGetPos.intStart = intValue
 
@@ -516,7 +516,7 @@ Partial Public Class frmREG122
             If (UtilDate.ToDate(objEDay).Minute = 0) OrElse (UtilDate.ToDate(objEDay).Minute = 30) Then intValue -= 1
 
             '補正処理//
-            If intValue > intMaxColum Then intValue = intMaxColum
+            If intValue > intMaxColumn Then intValue = intMaxColumn
             ' An end before the clamped start is raised to it, so a drawn range always spans at
             ' least one column.
             If P_fncGetPos.intStart > intValue Then intValue = P_fncGetPos.intStart

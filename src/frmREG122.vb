@@ -390,15 +390,15 @@ Partial Public Class frmREG122
             End If
 
             '休日区分
-            Dim HdId As HOLIDAY_ID
+            Dim enmHolidayId As HOLIDAY_ID
             ' The month list counts HOLIDAY_ID 0, 1 and 3 as normal, leave and holiday work, so
             ' these enum members must keep those integer values.
             If Me.radHoliday.Checked = True Then
-                HdId = HOLIDAY_ID.HOLIDAY
+                enmHolidayId = HOLIDAY_ID.HOLIDAY
             ElseIf Me.radHolidayWork.Checked = True Then
-                HdId = HOLIDAY_ID.HOLIDAY_WORK
+                enmHolidayId = HOLIDAY_ID.HOLIDAY_WORK
             Else
-                HdId = HOLIDAY_ID.NORMAL
+                enmHolidayId = HOLIDAY_ID.NORMAL
             End If
 
             strSql.Remove(0, strSql.Length)
@@ -437,7 +437,7 @@ Partial Public Class frmREG122
             strSql.Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(Me.iedSupplement.Text))				'[SUPPLEMENT]
             ' New entries are always inserted with OPEN_FLG 0.
             strSql.Append(vbCrLf).Append("    ,0")																	'[OPEN_FLG]
-            strSql.Append(vbCrLf).Append("    ,").Append(CType(HdId, Integer))									'[HOLIDAY_ID]
+            strSql.Append(vbCrLf).Append("    ,").Append(CType(enmHolidayId, Integer))									'[HOLIDAY_ID]
             strSql.Append(vbCrLf).Append(")")
 
         Catch ex As Exception

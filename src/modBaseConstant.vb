@@ -72,9 +72,9 @@ Module modBaseConstant
     ''' <summary>税関係 端数処理区分</summary>
     Public Enum TAX_ROUND As Byte
         ''' <summary>1:切捨て</summary>
-        CEIL = 1
+        FLOOR = 1
         ''' <summary>3:切上げ</summary>
-        FLOOR = 3
+        CEIL = 3
         ''' <summary>5:四捨五入</summary>
         ROUND = 5
     End Enum

@@ -42,9 +42,9 @@ Module modBaseVariable
         ''' <summary>予定表示用チップ</summary>
         Public objTip As RichTip
         ''' <summary>日種別の凡例の配置</summary>
-        Public lblNoteLeft, lblNoteTop, lblNoteWidth, lblNoteHeight, lblNoteTilt As Integer
+        Public lblNoteLeft, lblNoteTop, lblNoteWidth, lblNoteHeight, lblNoteLineStep As Integer
         ''' <summary>休暇種別の凡例の配置</summary>
-        Public eshNoteLeft, eshNoteTop, eshNoteWidth, eshNoteHeight, eshNoteTilt As Integer
+        Public eshNoteLeft, eshNoteTop, eshNoteWidth, eshNoteHeight, eshNoteLineStep As Integer
     End Structure
 
     ''' <summary>データベース</summary>
@@ -54,7 +54,7 @@ Module modBaseVariable
     ''' <summary>画面情報</summary>
     Public G_stcScInfo As ScreenInfo = New ScreenInfo With {
         .datDate = Date.Today, .strGroupCd = String.Empty,
-        .lblNoteLeft = 8, .lblNoteTop = 4, .lblNoteWidth = 20, .lblNoteHeight = 20, .lblNoteTilt = 24,
-        .eshNoteLeft = 380, .eshNoteTop = 4, .eshNoteWidth = 32, .eshNoteHeight = 20, .eshNoteTilt = 24}
+        .lblNoteLeft = 8, .lblNoteTop = 4, .lblNoteWidth = 20, .lblNoteHeight = 20, .lblNoteLineStep = 24,
+        .eshNoteLeft = 380, .eshNoteTop = 4, .eshNoteWidth = 32, .eshNoteHeight = 20, .eshNoteLineStep = 24}
 
 End Module

@@ -5,7 +5,7 @@ Namespace TORVAVIK.Win.Controls
         Inherits GrapeCity.Win.ElTabelle.Sheet
 
         ''' <summary>How a sorted column's header is marked.</summary>
-        Public Enum SrotStrings
+        Public Enum SortStrings
             Arrow = 0
             表示文字列
             Display
@@ -16,7 +16,7 @@ Namespace TORVAVIK.Win.Controls
 
         Public Property SortAscString As String
         Public Property SortDescString As String
-        Public Property SrotString As SrotStrings
+        Public Property SortString As SortStrings
     End Class
 
 End Namespace
