@@ -244,7 +244,7 @@ Public Class frmMST062
                     Else
                         ' The preview text is the enum name, the same literal P_fncDisp selects
                         ' for loaded rows.
-                        eshList(LIST_COL_NO.SAMPLE, iRow).Text = CType(LIST_COL_NO.SAMPLE, LIST_COL_NO).ToString
+                        eshList(LIST_COL_NO.SAMPLE, iRow).Text = LIST_COL_NO.SAMPLE.ToString
                         eshList(LIST_COL_NO.SAMPLE, iRow).ForeColor = _
                                             System.Drawing.ColorTranslator.FromWin32(CType(eshList(iCol, iRow).Text, Integer))
                     End If
@@ -431,7 +431,7 @@ Public Class frmMST062
 
             ' The column count follows LIST_COL_NO. The enum order must match the column order of
             ' the SELECT in P_fncDisp.
-            eshList.MaxColumns = CType([Enum].GetNames(GetType(LIST_COL_NO)).Length, Integer)
+            eshList.MaxColumns = [Enum].GetNames(GetType(LIST_COL_NO)).Length
             ' This gives an empty grid 50 entry rows. P_fncDisp pads to the same count after
             ' loading.
             eshList.MaxRows = 50
@@ -527,7 +527,7 @@ Public Class frmMST062
             strSql.Append(vbCrLf).Append("    ,BMT062.END_TIME")
             ' A constant literal fills the preview column, so every loaded row shows the preview
             ' text.
-            strSql.Append(vbCrLf).Append("    ,").Append(TORVAVIK.Common.Utility.UtilString.ToSql(CType(LIST_COL_NO.SAMPLE, LIST_COL_NO).ToString)).Append("           AS SAMPLE")
+            strSql.Append(vbCrLf).Append("    ,").Append(TORVAVIK.Common.Utility.UtilString.ToSql(LIST_COL_NO.SAMPLE.ToString)).Append("           AS SAMPLE")
             strSql.Append(vbCrLf).Append("    ,BMT062.DISP_COLOR")
             strSql.Append(vbCrLf).Append("    ,BMT062.DISP_FCOLOR")
             strSql.Append(vbCrLf).Append("    ,BMT062.MEMO")
@@ -578,7 +578,6 @@ Public Class frmMST062
             ' The whole table is replaced. Rows removed from the grid disappear from BMT062, and
             ' every saved row gets a new ISRT_DT and ISRT_USER.
             G_objDbClient.ExecuteNonQuery(" DELETE FROM BMT062 ")
-            Dim blnInsertCheck As Boolean = False
             For iCnt = 0 To eshList.MaxRows - 1
                 If eshList(LIST_COL_NO.WORK_SHIFT, iCnt).Text.CompareTo(String.Empty) = 0 OrElse _
                         IsNothing(eshList(LIST_COL_NO.START_TIME, iCnt).Value) OrElse _

@@ -553,7 +553,7 @@ Public Class frmMST063
 
                 ' Seeds the combo cell from the joined name in the hidden FUNC_ID_NM column.
                 G_fncSetSupComboValue(eshList.Item(LIST_COL_NO.FUNC_ID, intRowCnt), _
-                                      CType(eshList.Item(LIST_COL_NO.FUNC_ID_NM, intRowCnt), GrapeCity.Win.ElTabelle.Cell).Text)
+                                      eshList.Item(LIST_COL_NO.FUNC_ID_NM, intRowCnt).Text)
 
                 ' Turns the stored Win32 integers back into colours for the preview cell.
                 eshList.Item(LIST_COL_NO.SAMPLE, intRowCnt).BackColor = System.Drawing.ColorTranslator.FromWin32(CInt(eshList.Item(LIST_COL_NO.DISP_COLOR, intRowCnt).Value))

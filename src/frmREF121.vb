@@ -864,7 +864,6 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
         Dim lngI As Integer = 0
 
         Try
-            Dim lblTemp As Label = Nothing
             Dim strSql As StringBuilder
             Dim dtrData As System.Data.Common.DbDataReader
             strSql = New StringBuilder
@@ -924,7 +923,6 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
             Finally
                 If dtrData IsNot Nothing Then dtrData.Dispose()
             End Try
-            lblTemp = Nothing
             ' Holiday types are added to the legend only outside MONTH mode.
             If Not P_enmFormType = frmREG120.FORM_TYPE.MONTH Then
                 Dim lblCell As Label = Nothing

@@ -18,9 +18,9 @@ Public Class frmREF122
 #Region " フィールド定義 "
 
     '"表示"色
-    Private objShiftRangeColor As Color = System.Drawing.Color.FromArgb(CType(255, Integer), CType(255, Integer), CType(255, Integer), CType(192, Integer))
+    Private objShiftRangeColor As Color = System.Drawing.Color.FromArgb(255, 255, 255, 192)
     '"名前"色
-    Private objNmRangeColor As Color = System.Drawing.Color.FromArgb(CType(255, Integer), CType(255, Integer), CType(255, Integer), CType(255, Integer))
+    Private objNmRangeColor As Color = System.Drawing.Color.FromArgb(255, 255, 255, 255)
 
     '区分領域色
     Private lblHolidayColor() As Label
@@ -59,9 +59,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -76,9 +75,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -93,9 +91,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -113,7 +110,7 @@ Public Class frmREF122
             Call P_fncInitNotes(Me.pnlNote)
 
             '領域のすべてのコントロールを初期化
-            Call G_fncClearControl(CType(Me, Control))
+            Call G_fncClearControl(Me)
 
             '日付項目のMask,範囲チェック
             Call G_fncSetInputManConfig(Me.idaDispDay, 1)
@@ -132,9 +129,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                   "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         Finally
             Me.Enabled = True
         End Try
@@ -150,9 +146,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -164,9 +159,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -199,9 +193,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                     "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -230,9 +223,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -258,9 +250,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -275,9 +266,8 @@ Public Class frmREF122
                 eshList.MaxRows = 0
                 '初期SetFocus 
                 Dim strMsg As String = "日付を入力してください。"
-                Dim intResult As Integer
-                intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Exclamation, _
-                                        My.Application.Info.Title)
+                G_fncMsgBox(strMsg, MsgBoxStyle.Exclamation, _
+                            My.Application.Info.Title)
                 idaDispDay.Focus()
                 Exit Sub
             End If
@@ -300,9 +290,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -315,9 +304,8 @@ Public Class frmREF122
             ' With no rows there is nothing to export, so only the message is shown.
             If eshList.MaxRows = 0 Then
                 Dim strMsg As String = "該当データが存在しません。"
-                Dim intResult As Integer
-                intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+                G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
             Else
                 '初期カーソル
                 Me.Cursor = Cursors.WaitCursor
@@ -330,9 +318,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -347,9 +334,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -362,9 +348,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                     "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -405,9 +390,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                    "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -423,9 +407,8 @@ Public Class frmREF122
         Catch exp As Exception
             Dim strMsg As String = Me.Text & "でエラーが発生しました。" & ControlChars.CrLf & _
                                  "内容：" & exp.Message
-            Dim intResult As Integer
-            intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
-                                    My.Application.Info.Title)
+            G_fncMsgBox(strMsg, MsgBoxStyle.Critical, _
+                        My.Application.Info.Title)
         End Try
     End Sub
 
@@ -464,9 +447,8 @@ Public Class frmREF122
                 eshList.MaxRows = 0
                 '初期SetFocus 
                 Dim strMsg As String = "日付を入力してください。"
-                Dim intResult As Integer
-                intResult = G_fncMsgBox(strMsg, MsgBoxStyle.Exclamation, _
-                                        My.Application.Info.Title)
+                G_fncMsgBox(strMsg, MsgBoxStyle.Exclamation, _
+                            My.Application.Info.Title)
                 idaDispDay.Focus()
                 Exit Function
             End If

@@ -11,9 +11,9 @@ Imports GrapeCity.Win.ElTabelle
 Public Class frmREF123
 
 #Region "変数"
-    Private objNmRangeColor As Color = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-    Private objNowTimeBColor As Color = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(49, Byte), Integer), CType(CType(106, Byte), Integer), CType(CType(197, Byte), Integer))
-    Private objNowTimeFColor As Color = Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+    Private objNmRangeColor As Color = Color.FromArgb(255, 255, 255, 255)
+    Private objNowTimeBColor As Color = Color.FromArgb(255, 49, 106, 197)
+    Private objNowTimeFColor As Color = Color.FromArgb(255, 255, 255, 255)
     ''' <summary>
     ''' Kept only when SAT001 has no CODE '0' row for this form.
     ''' </summary>
@@ -161,7 +161,7 @@ Public Class frmREF123
     ' 引数      :　　         なし
     ' 戻り値    :　　         なし
     '*********************************************************************************
-    Private Sub frmREF122_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
+    Private Sub frmREF123_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
                 Handles Me.FormClosed
         Try
             Dispose()

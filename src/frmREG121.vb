@@ -1115,8 +1115,6 @@ Next_Data:
         Dim strUsr As String
 
         Try
-            Dim colTime() As Object = Nothing
-
             For i As Integer = 0 To eshSheet.MaxRows - 1 Step 6
 
                 strUsr = eshSheet(LIST_COL_NO.USER_CD, i).Text
@@ -1134,8 +1132,6 @@ Next_Data:
                         datTime = datTime.AddYears(1)
                     End If
 
-                    Erase colTime
-
                     Dim objSQL As New System.Text.StringBuilder
 
                     '削除
@@ -1148,15 +1144,11 @@ Next_Data:
                     ' its stored row.
                     G_objDbClient.ExecuteNonQuery(objSQL.ToString)
 
-                    Erase colTime
-
                     ' Here j is the day column and i the block's first row, the reverse of the
                     ' other loops.
                     If eshSheet(j, i).Text.CompareTo(String.Empty) = 0 Then
                         Continue For
                     End If
-
-                    Erase colTime
 
                     objSQL = New System.Text.StringBuilder
 
@@ -1205,8 +1197,6 @@ Next_Data:
                         .Append(vbCrLf).Append(")")
                     End With
                     G_objDbClient.ExecuteNonQuery(objSQL.ToString)
-
-                    Erase colTime
                 Next
             Next
 

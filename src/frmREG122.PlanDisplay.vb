@@ -192,9 +192,6 @@ Partial Public Class frmREG122
                 .FreezeColumns = 0
             End With
 
-            Dim objBork As Object
-            objBork = Nothing
-
             Dim strSQL As StringBuilder
             strSQL = New StringBuilder
 
@@ -282,13 +279,8 @@ Partial Public Class frmREG122
                 End While
             End Using
 
-            objBork = Nothing
-
-
             '==================================================================================================
 
-
-            objBork = Nothing
             Dim strDtlSql As StringBuilder
 
             strDtlSql = New StringBuilder
@@ -379,9 +371,6 @@ Partial Public Class frmREG122
                 End While
             End Using
 
-            objBork = Nothing
-
-
             '行数は一行目以上保持//
             If eshSheet.MaxRows = 0 Then
                 ' At least one row is kept so the border range below, which ends at MaxRows - 1,
@@ -397,8 +386,6 @@ Partial Public Class frmREG122
             '毎回罫線を設定する//
             eshSheet.SetBorder(New Range(0, 0, eshSheet.MaxColumns - 1, eshSheet.MaxRows - 1), New BorderLine(G_stcUserInfo.objSheetLineColor, 7), 63)
 
-            Dim objMove As Object
-            objMove = Nothing
             '左端に移動//
             Dim intMorningColumn As Integer
             intMorningColumn = 19
@@ -408,7 +395,6 @@ Partial Public Class frmREG122
             ' Under the P_fncGetPos layout column 19 is the 09:00 half hour, so the view opens
             ' scrolled to the morning.
             eshSheet.TopLeft = New Position(intMorningColumn, 0)
-            objMove = Nothing
 
         Catch ex As Exception
             Throw
@@ -566,12 +552,6 @@ Partial Public Class frmREG122
     ''' <remarks></remarks>
     Private Function P_fncViewSheetResize() As Boolean
         Try
-            'シートサイズ//
-            Dim intTempWidth As Integer
-            intTempWidth = lblInfo.Width
-            Dim intTempHight As Integer
-            intTempHight = spcContents.Panel1.Height - lblInfo.Height - 16
-
             'シートサイズ//
             lblInfo.Location = New Point(4, 4)
             ' The sheet sits 4 pixels below the label and takes the panel height less the label

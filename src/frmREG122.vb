@@ -719,7 +719,7 @@ Partial Public Class frmREG122
                     ' The row for dtDispDay becomes active. If the month has no such row, the
                     ' active position is left unchanged.
                     If stcPlanInfo.dtPlanDt.CompareTo(dtDispDay.Date) = 0 Then
-                        eshSheet.ActivePosition = New GrapeCity.Win.ElTabelle.Position(CInt(intCol), i)
+                        eshSheet.ActivePosition = New GrapeCity.Win.ElTabelle.Position(intCol, i)
                         Exit For
                     End If
 
