@@ -9,9 +9,8 @@ Imports QuaneNo.modBaseFunction
 ''' </summary>
 Public Class frmMST063
     ''' <summary>
-    ''' Column indices of eshList. Some code uses literal indices 0 to 4 instead of these names, and
-    ''' the SELECT in P_fncDisp lists its columns in this same order, so reordering members means
-    ''' changing all of them together.
+    ''' Column indices of eshList. The SELECT in P_fncDisp lists its columns in this same order, so
+    ''' reordering members means changing both together.
     ''' </summary>
     Private Enum LIST_COL_NO
         WORK_KIND_CD                    '0.予定種別コード
@@ -150,11 +149,11 @@ Public Class frmMST063
                         '色の初期表示
                         Select Case intCol
                             Case LIST_COL_NO.DISP_COLOR
-                                ' Column 2 is SAMPLE. The dialog opens on the preview cell's
-                                ' current colours, not on the stored number.
-                                clrPicker.Color = eshList.Item(2, intRow).BackColor
+                                ' The dialog opens on the preview cell's current colours, not on
+                                ' the stored number.
+                                clrPicker.Color = eshList.Item(LIST_COL_NO.SAMPLE, intRow).BackColor
                             Case LIST_COL_NO.DISP_FCOLOR
-                                clrPicker.Color = eshList.Item(2, intRow).ForeColor
+                                clrPicker.Color = eshList.Item(LIST_COL_NO.SAMPLE, intRow).ForeColor
                         End Select
                         clrPicker.FullOpen = True
                         clrPicker.AnyColor = True
@@ -170,9 +169,9 @@ Public Class frmMST063
                                 ' ToWin32 packs red into the low byte. For example, pure red (255,
                                 ' 0, 0) gives 255 and pure blue gives 16711680. The largest value,
                                 ' 16777215, fits the 8-digit number editor set for this column.
-                                eshList.Item(3, intRow).Text = System.Drawing.ColorTranslator.ToWin32(clrPicker.Color)
+                                eshList.Item(LIST_COL_NO.DISP_COLOR, intRow).Text = System.Drawing.ColorTranslator.ToWin32(clrPicker.Color)
                             Case LIST_COL_NO.DISP_FCOLOR
-                                eshList.Item(4, intRow).Text = System.Drawing.ColorTranslator.ToWin32(clrPicker.Color)
+                                eshList.Item(LIST_COL_NO.DISP_FCOLOR, intRow).Text = System.Drawing.ColorTranslator.ToWin32(clrPicker.Color)
                         End Select
                     End Using
             End Select
@@ -262,19 +261,19 @@ Public Class frmMST063
                 For intRowCnt = 0 To eshList.MaxRows - 1
 
                     '全体入力省略チェック
-                    If eshList.Item(0, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(1, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
+                    If eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(LIST_COL_NO.WORK_KIND_NM, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
                         ' A row with both code and name empty is skipped, wherever it stands, so
                         ' blank rows above the data leave the rows below them checked and saved.
                         Continue For
                     End If
 
                     '空データ時
-                    If Not G_fncSheetNeedCheck(eshList, eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt), eshList.ColumnHeaders(0, 0).Value) Then
+                    If Not G_fncSheetNeedCheck(eshList, eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt), eshList.ColumnHeaders(LIST_COL_NO.WORK_KIND_CD, 0).Value) Then
                         eshList.ActivePosition = New GrapeCity.Win.ElTabelle.Position(LIST_COL_NO.WORK_KIND_CD, intRowCnt)
                         Exit Try
                     End If
 
-                    If Not G_fncSheetNeedCheck(eshList, eshList.Item(LIST_COL_NO.WORK_KIND_NM, intRowCnt), eshList.ColumnHeaders(1, 0).Value) Then
+                    If Not G_fncSheetNeedCheck(eshList, eshList.Item(LIST_COL_NO.WORK_KIND_NM, intRowCnt), eshList.ColumnHeaders(LIST_COL_NO.WORK_KIND_NM, 0).Value) Then
                         eshList.ActivePosition = New GrapeCity.Win.ElTabelle.Position(LIST_COL_NO.WORK_KIND_NM, intRowCnt)
                         Exit Try
                     End If
@@ -303,12 +302,12 @@ Public Class frmMST063
 
                     '重複データチェック
                     For intRowCnt2 = intRowCnt + 1 To eshList.MaxRows - 1
-                        If eshList.Item(0, intRowCnt).Text = eshList.Item(0, intRowCnt2).Text Then
+                        If eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt).Text = eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt2).Text Then
 
-                            G_fncMsgBox(eshList.ColumnHeaders(0, 0).Value & "が重複している為、登録できません。" & ControlChars.CrLf & _
+                            G_fncMsgBox(eshList.ColumnHeaders(LIST_COL_NO.WORK_KIND_CD, 0).Value & "が重複している為、登録できません。" & ControlChars.CrLf & _
                                         "（" & intRowCnt + 1 & "行目と" & intRowCnt2 + 1 & "行目）", _
                                         MsgBoxStyle.Exclamation, My.Application.Info.Title)
-                            eshList.ActivePosition = New GrapeCity.Win.ElTabelle.Position(0, intRowCnt2)
+                            eshList.ActivePosition = New GrapeCity.Win.ElTabelle.Position(LIST_COL_NO.WORK_KIND_CD, intRowCnt2)
                             eshList.Focus()
                             Exit Try
                         End If
@@ -434,7 +433,7 @@ Public Class frmMST063
         Try
             Dim Col(0) As Integer '一列だけ指定
 
-            Col(0) = 12
+            Col(0) = GrapeCity.Win.ElTabelle.ShortcutAction.ActivateNextCellInRow
             eshList.ShortCuts.Add(Keys.Enter, Col)
             eshList.AllowClipboard = True
             'シートの設定
@@ -454,24 +453,24 @@ Public Class frmMST063
             eshList.AutoExtendLastColumn = True                    '最後列自動拡張（横に間延び）
             eshList.ColumnHeaders.Font = New Font("ＭＳ ゴシック", 9) '列見出しのフォント
             '列名称の設定
-            eshList.ColumnHeaders(0, 0).Value = "予定種別コード"
-            eshList.ColumnHeaders(1, 0).Value = "予定種別名"
-            eshList.ColumnHeaders(2, 0).Value = "プレビュー"
-            eshList.ColumnHeaders(3, 0).Value = "表示背景色"
-            eshList.ColumnHeaders(4, 0).Value = "表示文字色"
-            eshList.ColumnHeaders(5, 0).Value = "機能ID"
-            eshList.ColumnHeaders(6, 0).Value = "機能ID"
-            eshList.ColumnHeaders(7, 0).Value = "備考"
+            eshList.ColumnHeaders(LIST_COL_NO.WORK_KIND_CD, 0).Value = "予定種別コード"
+            eshList.ColumnHeaders(LIST_COL_NO.WORK_KIND_NM, 0).Value = "予定種別名"
+            eshList.ColumnHeaders(LIST_COL_NO.SAMPLE, 0).Value = "プレビュー"
+            eshList.ColumnHeaders(LIST_COL_NO.DISP_COLOR, 0).Value = "表示背景色"
+            eshList.ColumnHeaders(LIST_COL_NO.DISP_FCOLOR, 0).Value = "表示文字色"
+            eshList.ColumnHeaders(LIST_COL_NO.FUNC_ID, 0).Value = "機能ID"
+            eshList.ColumnHeaders(LIST_COL_NO.FUNC_ID_NM, 0).Value = "機能ID"
+            eshList.ColumnHeaders(LIST_COL_NO.MEMO, 0).Value = "備考"
 
             '列幅設定
-            eshList.Columns(0).Width = 100
-            eshList.Columns(1).Width = 150
-            eshList.Columns(2).Width = 100
-            eshList.Columns(3).Width = 100
-            eshList.Columns(4).Width = 100
-            eshList.Columns(5).Width = 100
-            eshList.Columns(6).Width = 100
-            eshList.Columns(7).Width = 100
+            eshList.Columns(LIST_COL_NO.WORK_KIND_CD).Width = 100
+            eshList.Columns(LIST_COL_NO.WORK_KIND_NM).Width = 150
+            eshList.Columns(LIST_COL_NO.SAMPLE).Width = 100
+            eshList.Columns(LIST_COL_NO.DISP_COLOR).Width = 100
+            eshList.Columns(LIST_COL_NO.DISP_FCOLOR).Width = 100
+            eshList.Columns(LIST_COL_NO.FUNC_ID).Width = 100
+            eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Width = 100
+            eshList.Columns(LIST_COL_NO.MEMO).Width = 100
 
             ' FUNC_ID_NM stays hidden except during Excel output.
             eshList.Columns(LIST_COL_NO.FUNC_ID_NM).Hidden = True
@@ -595,7 +594,7 @@ Public Class frmMST063
             For intRowCnt = 0 To eshList.MaxRows - 1
 
                 '全体入力省略チェック
-                If eshList.Item(0, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(1, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
+                If eshList.Item(LIST_COL_NO.WORK_KIND_CD, intRowCnt).Text.CompareTo(String.Empty) = 0 AndAlso eshList.Item(LIST_COL_NO.WORK_KIND_NM, intRowCnt).Text.CompareTo(String.Empty) = 0 Then
                     Continue For
                 End If
 

@@ -441,7 +441,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
     Private Sub btnUserCd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserCd.Click
         Try
             Using frmLST000 As New frmLST000
-                With frmLST000.F_fncShow(1, "", "", "", False)
+                With frmLST000.F_fncShow(MASTER_NO.USER, "", "", "", False)
                     If Not .blnReturn Then Exit Sub
                     iedUserCd.Text = .strCode
                     lblUserNm.Text = .strName
@@ -569,7 +569,7 @@ Partial Public Class frmREF121 : Inherits QuaneNo.frmBase
     Private Sub btnGroupCd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGroupCd.Click
         Try
             Using frmLST000 As New frmLST000
-                With frmLST000.F_fncShow(61, "", "", "", False)
+                With frmLST000.F_fncShow(MASTER_NO.GROUP, "", "", "", False)
                     If Not .blnReturn Then Exit Sub
                     iedGroupCd.Text = .strCode
                     lblGroupNm.Text = .strName

@@ -181,7 +181,7 @@ Public Class frmREF122
 
             ' frmLST000 is disposed right after it returns; the code and name are taken only when
             ' blnReturn is True.
-            stcRtn = frmLST000.F_fncShow(61, "", "", "", False)
+            stcRtn = frmLST000.F_fncShow(MASTER_NO.GROUP, "", "", "", False)
             frmLST000.Dispose()
             If stcRtn.blnReturn = True Then
                 iedGroupCd.Text = stcRtn.strCode
@@ -374,12 +374,12 @@ Public Class frmREF122
             ' For a day column c (1 to 7) the tip text is kept in hidden column c+7, written when the
             ' plan rows are filled. No text there means no plan was written on that row; the name
             ' column 0 has no tip.
-            If e.Column < 1 OrElse eshList(e.Column + 7, e.Row).Text = "" Then Exit Sub
+            If e.Column < 1 OrElse eshList(e.Column + DISP_DT, e.Row).Text = "" Then Exit Sub
 
             Dim strParam() As String
             ' The stored text is the detail block, a comma, then the member name. It is split at
             ' the last comma, so part 0 is the detail with any comma of its own and part 1 the name.
-            strParam = RegularExpressions.Regex.Split(eshList(e.Column + 7, e.Row).Text, ",(?=[^,]*$)")
+            strParam = RegularExpressions.Regex.Split(eshList(e.Column + DISP_DT, e.Row).Text, ",(?=[^,]*$)")
 
             If strParam(0) = "" Then Exit Sub
 
@@ -686,7 +686,7 @@ Public Class frmREF122
 
                         ' This hidden cell is read back by eshList_CellClick, which splits it on
                         ' the comma added here.
-                        eshList(intCol + 7, intRow).Text = strReturn & "," & dtrData("TMP_02_USER_NM") & ""
+                        eshList(intCol + DISP_DT, intRow).Text = strReturn & "," & dtrData("TMP_02_USER_NM") & ""
 
                     End If
 

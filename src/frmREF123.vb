@@ -258,7 +258,7 @@ Public Class frmREF123
         Try
             Dim stcLst000RtnInfo As frmLST000.Lst000_Return
 
-            stcLst000RtnInfo = frmLST000.F_fncShow(61, "", "", "", False)
+            stcLst000RtnInfo = frmLST000.F_fncShow(MASTER_NO.GROUP, "", "", "", False)
             frmLST000.Dispose()
             If stcLst000RtnInfo.blnReturn Then
                 iedGroupCd.Text = stcLst000RtnInfo.strCode

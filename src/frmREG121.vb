@@ -308,7 +308,7 @@ Public Class frmREG121
 
             dlgSub = New frmLST000
             Using dlgSub
-                rtn = dlgSub.F_fncShow(2, "", "", "", False) '部門指定
+                rtn = dlgSub.F_fncShow(MASTER_NO.SECTION, "", "", "", False) '部門指定
                 If rtn.blnReturn = False Then
                     Exit Sub
                 End If
@@ -612,8 +612,7 @@ Public Class frmREG121
     End Function
 
     Private Function P_fncDispList(ByRef eshSheet As TORVAVIK.Win.Controls.SheetEx, ByVal dtiDay As Date, ByVal strSectionCd As String) As Boolean
-        ' Same value as LIST_COL_NO.START_POS.
-        Const START_COL As Integer = 2      'データ表示開始列
+        Const START_COL As Integer = LIST_COL_NO.START_POS      'データ表示開始列
 
         Try
             Dim objSQL As New System.Text.StringBuilder
@@ -834,11 +833,11 @@ Public Class frmREG121
 
                     ' Time rows (block offsets 1, 2, 4 and 5) use the HH:mm date editor, and all
                     ' of them share this one editor instance.
-                    eshSheet(START_COL + intColIndex, intBlockRow + 1).Editor = dateEdit
-                    eshSheet(START_COL + intColIndex, intBlockRow + 2).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_START1).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_END1).Editor = dateEdit
 
-                    eshSheet(START_COL + intColIndex, intBlockRow + 4).Editor = dateEdit
-                    eshSheet(START_COL + intColIndex, intBlockRow + 5).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_START2).Editor = dateEdit
+                    eshSheet(START_COL + intColIndex, intBlockRow + LIST_ROW_NO.WORK_END2).Editor = dateEdit
 
 
                     strLastUserCd = dbReader("USER_CD").ToString()
@@ -883,10 +882,10 @@ Next_Data:
             ' Each six-row block gets a thick line under shift 1's end row (j + 2) and a double
             ' line under shift 2's end row (j + 5).
             For j = 0 To eshSheet.MaxRows - 1 Step 6
-                eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.START_POS, j + 2, eshSheet.MaxColumns - 1, j + 2), _
+                eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.START_POS, j + LIST_ROW_NO.WORK_END1, eshSheet.MaxColumns - 1, j + LIST_ROW_NO.WORK_END1), _
                                              New GrapeCity.Win.ElTabelle.BorderLine(Color.Black, GrapeCity.Win.ElTabelle.BorderLineStyle.Thick), GrapeCity.Win.ElTabelle.Borders.Bottom)
 
-                eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.START_POS, j + 5, eshSheet.MaxColumns - 1, j + 5), _
+                eshSheet.SetBorder(New GrapeCity.Win.ElTabelle.Range(LIST_COL_NO.START_POS, j + LIST_ROW_NO.WORK_END2, eshSheet.MaxColumns - 1, j + LIST_ROW_NO.WORK_END2), _
                                           New GrapeCity.Win.ElTabelle.BorderLine(Color.Black, GrapeCity.Win.ElTabelle.BorderLineStyle.Double), GrapeCity.Win.ElTabelle.Borders.Bottom)
             Next
 
@@ -1182,17 +1181,17 @@ Next_Data:
                         .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(G_stcUserInfo.strUserCd))
                         .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(strSec))
                         .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i).Text))
-                        .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + 1).Text))
-                        .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + 2).Text))
+                        .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + LIST_ROW_NO.WORK_START1).Text))
+                        .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + LIST_ROW_NO.WORK_END1).Text))
                         ' Shift 2 is stored as three NULLs when its code cell is empty.
-                        If eshList(j, i + 3).Text.CompareTo(String.Empty) = 0 Then
+                        If eshList(j, i + LIST_ROW_NO.WORK_SHIFT2).Text.CompareTo(String.Empty) = 0 Then
                             .Append(vbCrLf).Append("    ,NULL")
                             .Append(vbCrLf).Append("    ,NULL")
                             .Append(vbCrLf).Append("    ,NULL")
                         Else
-                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + 3).Text))
-                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + 4).Text))
-                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + 5).Text))
+                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + LIST_ROW_NO.WORK_SHIFT2).Text))
+                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + LIST_ROW_NO.WORK_START2).Text))
+                            .Append(vbCrLf).Append("    ,").Append(UtilString.ToSql(eshList(j, i + LIST_ROW_NO.WORK_END2).Text))
                         End If
                         .Append(vbCrLf).Append(")")
                     End With

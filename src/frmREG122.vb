@@ -193,7 +193,7 @@ Partial Public Class frmREG122
         Try
             If Not Me.P_fncConfirmDiscard() Then Exit Sub
             Using frmLST000 As New frmLST000
-                With frmLST000.F_fncShow(1, "", "", "", False)
+                With frmLST000.F_fncShow(MASTER_NO.USER, "", "", "", False)
                     If Not .blnReturn Then Exit Sub
                     iedUserCd.Text = .strCode
                     lblUserNm.Text = .strName

@@ -14,7 +14,7 @@ Namespace My
                                           Handles Me.Startup
             Try
 
-                G_objDbClient = New OleDbClient("QuaneNo.dat", "DB_PASSWORD")
+                G_objDbClient = New OleDbClient(F_DB_DATASOURCE, "DB_PASSWORD")
                 ' The signed-in user's details start empty on each launch.
                 G_stcUserInfo.Clear()
                 G_fncLogin(G_ADMIN_USER_CD)
