@@ -479,11 +479,11 @@ Public Class frmREF122
             eshList.RowHeaders.Visible = False                          '行ヘッダ非表示
             eshList.FreezeColumns = 1                                   '固定列設定
 
-            For intColCnt = 8 To eshList.MaxColumns - 1
+            For intColCnt = DISP_DT + 1 To eshList.MaxColumns - 1
                 eshList.Columns(intColCnt).Hidden = True
             Next
 
-            For intColCnt = 1 To 7
+            For intColCnt = 1 To DISP_DT
                 eshList.ColumnHeaders(intColCnt).Value = ""
             Next
 
@@ -596,7 +596,7 @@ Public Class frmREF122
 
                         intRowCnt = eshList.MaxRows - 1
                         intCol = 0
-                        eshList(intCol, intRowCnt).Text = CType(dtrData("TMP_02_USER_NM") & "", String)
+                        eshList(intCol, intRowCnt).Text = dtrData("TMP_02_USER_NM") & ""
                         eshList(intCol, intRowCnt).Editor = txeReadOnly
 
                         strWorkDt = ""
@@ -664,7 +664,7 @@ Public Class frmREF122
 
                     ' PLAN_DT is empty when the outer join found no plan for this member and day,
                     ' so no plan row is written.
-                    If CType(dtrData("PLAN_DT") & "", String) <> "" Then
+                    If dtrData("PLAN_DT") & "" <> "" Then
                         intRow = intRow + 1
 
                         '//行数が足りない場合、拡張する
@@ -747,7 +747,6 @@ Public Class frmREF122
             If G_stcScInfo.objTip IsNot Nothing Then G_stcScInfo.objTip.CloseTip()
 
             '//シートの横幅を取得
-            intWidth = Me.Width
             ' The sheet width less 20 is split evenly over the name column and seven day columns.
             ' For example, 988 - 20 = 968 gives 121 each.
             intWidth = eshList.Width - 20
